@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the tests' window work on one UI thread with its own message loop, as Main does, in a
+''' working folder that holds the install folder the program's Windows paths map to under
+''' MONO_IOMAP=all. The program's globals are shared, so the tests run one at a time.
+''' </summary>
+Public Module Ui
+
+    Private marshal As Control
+    Private ReadOnly guard As New Object
+    Private finestra As Form1
+
+    ''' <summary>The working folder; the install folder is C:/MB_Software/MB_Muro_3.0 below it.</summary>
+    Public Cartella As String
+
+    Private Sub Avvia()
+        SyncLock guard
+            If marshal IsNot Nothing Then Return
+            Cartella = Path.Combine(Path.GetTempPath(), "quarolia-tests-" & Process.GetCurrentProcess().Id)
+            Directory.CreateDirectory(Path.Combine(Cartella, "C:/MB_Software/MB_Muro_3.0"))
+            Directory.SetCurrentDirectory(Cartella)
+            Dim pronto As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+                                    Dim c As New Control()
+                                    c.CreateControl()
+                                    Dim h = c.Handle
+                                    marshal = c
+                                    pronto.Set()
+                                    Application.Run()
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            pronto.WaitOne()
+        End SyncLock
+    End Sub
+
+    Public Function Esegui(Of T)(f As Func(Of T)) As T
+        Avvia()
+        Return DirectCast(marshal.Invoke(f), T)
+    End Function
+
+    Public Sub Esegui(a As Action)
+        Avvia()
+        marshal.Invoke(a)
+    End Sub
+
+    ''' <summary>The main window, created and shown once as Main shows it, so Form1_Load has run.</summary>
+    Public Function Principale() As Form1
+        Return Esegui(Function()
+                          If finestra Is Nothing Then
+                              finestra = New Form1()
+                              finestra.Show()
+                              Application.DoEvents()
+                          End If
+                          Return finestra
+                      End Function)
+    End Function
+
+End Module
