@@ -1,4 +1,6 @@
+Imports System.Collections.Generic
 Imports System.IO
+Imports System.Linq
 Imports System.Threading
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -17,6 +19,23 @@ Public Module Ui
     ''' <summary>The working folder; the install folder is C:/MB_Software/MB_Muro_3.0 below it.</summary>
     Public Cartella As String
 
+    ''' <summary>
+    ''' Text of every message box the program showed; the watchdog closes each one, as a user
+    ''' pressing its default button would, so a test never waits on a modal box.
+    ''' </summary>
+    Public Messaggi As New List(Of String)
+    Private WithEvents Guardiano As System.Windows.Forms.Timer
+
+    Private Sub Guardiano_Tick(sender As Object, e As EventArgs) Handles Guardiano.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim campo = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                Messaggi.Add(f.Text & ": " & If(campo Is Nothing, "", CStr(campo.GetValue(f))))
+                f.Close()
+            End If
+        Next
+    End Sub
+
     Private Sub Avvia()
         SyncLock guard
             If marshal IsNot Nothing Then Return
@@ -30,6 +49,8 @@ Public Module Ui
                                     c.CreateControl()
                                     Dim h = c.Handle
                                     marshal = c
+                                    Guardiano = New System.Windows.Forms.Timer With {.Interval = 100}
+                                    Guardiano.Start()
                                     pronto.Set()
                                     Application.Run()
                                 End Sub)
@@ -49,6 +70,11 @@ Public Module Ui
         Avvia()
         marshal.Invoke(a)
     End Sub
+
+    ''' <summary>The open windows of type T, oldest first.</summary>
+    Public Function Aperte(Of T As Form)() As List(Of T)
+        Return Esegui(Function() Application.OpenForms.OfType(Of T)().ToList())
+    End Function
 
     ''' <summary>The main window, created and shown once as Main shows it, so Form1_Load has run.</summary>
     Public Function Principale() As Form1
