@@ -45,6 +45,7 @@ Partial Public Class Form1
         Leggi_File_ini()
         Leggi_File_SIS_ini()
         Leggi_File_PT_ini()
+        Imposta_Materiali_CA()
 
         ' 13 total labels matches the highest NC_Descrizioni index used below. These counts are
         ' set before Leggi_File_CB_ini is called.

@@ -1,6 +1,7 @@
 Option Strict Off
 Option Explicit On
 Partial Module Module3
+    Private Const pi As Double = Math.PI
 
     Public Sub Calcola_Aree_Terreno_su_Fondazione()
         ' Calcola Nro e Area dei Conci di Terreno appoggiato sulla fondazione

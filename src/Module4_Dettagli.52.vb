@@ -1,6 +1,7 @@
 Imports VB = Microsoft.VisualBasic
 Imports System.math
 Partial Module Module4_Dettagli
+    Private Const PG As Double = Math.PI
 
     ''' <summary>
     ''' Writes the Bishop iteration summary for trial surface (i, j) under load combination NC. Each
