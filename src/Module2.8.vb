@@ -65,6 +65,7 @@ Partial Module Module2
             Next
         End If
 
+        Calcola_Estremi_Strati()
         If Modalita_Gstab Then
             ' Only the grid's far corner can extend the extents.
             xo = Origine_Maglia.X + (Nro_Centri_X - 1) * Passo
