@@ -302,6 +302,12 @@ Partial Module Module2
         alfa_cc = 0.85
         gamma_s = 1.15
 
+        ' Bar spacings in cm, read by Form_CA to turn the area per metre into bars.
+        Passo_Barre_Fond_inf = 20
+        Passo_Barre_Fond_sup = 20
+        Passo_Barre_Elev_Post = 20
+        Passo_Barre_Elev_Ant = 20
+
     End Sub
 
 End Module
