@@ -14,7 +14,7 @@ for f in INFO.txt Manuale_Uso.pdf; do [ -f "$HERE/src/$f" ] && cp "$HERE/src/$f"
 export MONO_IOMAP=all PATH="$HERE/stubs:$PATH"
 if [ -z "$DISPLAY" ]; then
     export DISPLAY=:${QUAROLIA_DISPLAY:-77}
-    Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    Xvfb "$DISPLAY" -screen 0 1600x1200x24 >/dev/null 2>&1 &
     sleep 1
     openbox >/dev/null 2>&1 &
 fi

@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 if [ -z "$DISPLAY" ]; then
     export DISPLAY=:${QUAROLIA_DISPLAY:-91}
-    Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    Xvfb "$DISPLAY" -screen 0 1600x1200x24 >/dev/null 2>&1 &
     sleep 1
     openbox >/dev/null 2>&1 &
     sleep 1

@@ -1223,7 +1223,7 @@ Partial Class Form1
         Me.RIB_4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_4.Location = New System.Drawing.Point(224, 408)
         Me.RIB_4.Name = "RIB_4"
-        Me.RIB_4.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_4.Size = New System.Drawing.Size(40, 18)
         Me.RIB_4.TabIndex = 81
         Me.RIB_4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1234,7 +1234,7 @@ Partial Class Form1
         Me.CAP_4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_4.Location = New System.Drawing.Point(264, 408)
         Me.CAP_4.Name = "CAP_4"
-        Me.CAP_4.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_4.Size = New System.Drawing.Size(40, 18)
         Me.CAP_4.TabIndex = 82
         Me.CAP_4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1245,7 +1245,7 @@ Partial Class Form1
         Me.CAP_2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_2.Location = New System.Drawing.Point(264, 360)
         Me.CAP_2.Name = "CAP_2"
-        Me.CAP_2.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_2.Size = New System.Drawing.Size(40, 18)
         Me.CAP_2.TabIndex = 80
         Me.CAP_2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1256,7 +1256,7 @@ Partial Class Form1
         Me.SCIV_2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_2.Location = New System.Drawing.Point(184, 360)
         Me.SCIV_2.Name = "SCIV_2"
-        Me.SCIV_2.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_2.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_2.TabIndex = 78
         Me.SCIV_2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1267,7 +1267,7 @@ Partial Class Form1
         Me.CAP_5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_5.Location = New System.Drawing.Point(264, 432)
         Me.CAP_5.Name = "CAP_5"
-        Me.CAP_5.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_5.Size = New System.Drawing.Size(40, 18)
         Me.CAP_5.TabIndex = 79
         Me.CAP_5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1278,7 +1278,7 @@ Partial Class Form1
         Me.SCIV_5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_5.Location = New System.Drawing.Point(184, 432)
         Me.SCIV_5.Name = "SCIV_5"
-        Me.SCIV_5.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_5.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_5.TabIndex = 86
         Me.SCIV_5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1289,7 +1289,7 @@ Partial Class Form1
         Me.RIB_6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_6.Location = New System.Drawing.Point(224, 456)
         Me.RIB_6.Name = "RIB_6"
-        Me.RIB_6.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_6.Size = New System.Drawing.Size(40, 18)
         Me.RIB_6.TabIndex = 87
         Me.RIB_6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1300,7 +1300,7 @@ Partial Class Form1
         Me.CAP_6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_6.Location = New System.Drawing.Point(264, 456)
         Me.CAP_6.Name = "CAP_6"
-        Me.CAP_6.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_6.Size = New System.Drawing.Size(40, 18)
         Me.CAP_6.TabIndex = 85
         Me.CAP_6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1311,7 +1311,7 @@ Partial Class Form1
         Me.SCIV_6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_6.Location = New System.Drawing.Point(184, 456)
         Me.SCIV_6.Name = "SCIV_6"
-        Me.SCIV_6.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_6.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_6.TabIndex = 83
         Me.SCIV_6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1322,7 +1322,7 @@ Partial Class Form1
         Me.RIB_7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_7.Location = New System.Drawing.Point(224, 480)
         Me.RIB_7.Name = "RIB_7"
-        Me.RIB_7.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_7.Size = New System.Drawing.Size(40, 18)
         Me.RIB_7.TabIndex = 84
         Me.RIB_7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1333,7 +1333,7 @@ Partial Class Form1
         Me.CAP_7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_7.Location = New System.Drawing.Point(264, 480)
         Me.CAP_7.Name = "CAP_7"
-        Me.CAP_7.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_7.Size = New System.Drawing.Size(40, 18)
         Me.CAP_7.TabIndex = 77
         Me.CAP_7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1344,7 +1344,7 @@ Partial Class Form1
         Me.SCIV_7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_7.Location = New System.Drawing.Point(184, 480)
         Me.SCIV_7.Name = "SCIV_7"
-        Me.SCIV_7.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_7.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_7.TabIndex = 70
         Me.SCIV_7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1355,7 +1355,7 @@ Partial Class Form1
         Me.RIB_2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_2.Location = New System.Drawing.Point(224, 360)
         Me.RIB_2.Name = "RIB_2"
-        Me.RIB_2.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_2.Size = New System.Drawing.Size(40, 18)
         Me.RIB_2.TabIndex = 71
         Me.RIB_2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1366,7 +1366,7 @@ Partial Class Form1
         Me.CAP_1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_1.Location = New System.Drawing.Point(264, 336)
         Me.CAP_1.Name = "CAP_1"
-        Me.CAP_1.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_1.Size = New System.Drawing.Size(40, 18)
         Me.CAP_1.TabIndex = 69
         Me.CAP_1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1377,7 +1377,7 @@ Partial Class Form1
         Me.SCIV_1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_1.Location = New System.Drawing.Point(184, 336)
         Me.SCIV_1.Name = "SCIV_1"
-        Me.SCIV_1.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_1.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_1.TabIndex = 67
         Me.SCIV_1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1388,7 +1388,7 @@ Partial Class Form1
         Me.RIB_1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_1.Location = New System.Drawing.Point(224, 336)
         Me.RIB_1.Name = "RIB_1"
-        Me.RIB_1.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_1.Size = New System.Drawing.Size(40, 18)
         Me.RIB_1.TabIndex = 68
         Me.RIB_1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1399,7 +1399,7 @@ Partial Class Form1
         Me.SCIV_4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_4.Location = New System.Drawing.Point(184, 408)
         Me.SCIV_4.Name = "SCIV_4"
-        Me.SCIV_4.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_4.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_4.TabIndex = 75
         Me.SCIV_4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1410,7 +1410,7 @@ Partial Class Form1
         Me.RIB_5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_5.Location = New System.Drawing.Point(224, 432)
         Me.RIB_5.Name = "RIB_5"
-        Me.RIB_5.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_5.Size = New System.Drawing.Size(40, 18)
         Me.RIB_5.TabIndex = 76
         Me.RIB_5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1421,7 +1421,7 @@ Partial Class Form1
         Me.SCIV_3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_3.Location = New System.Drawing.Point(184, 384)
         Me.SCIV_3.Name = "SCIV_3"
-        Me.SCIV_3.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_3.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_3.TabIndex = 74
         Me.SCIV_3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1432,7 +1432,7 @@ Partial Class Form1
         Me.RIB_3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_3.Location = New System.Drawing.Point(224, 384)
         Me.RIB_3.Name = "RIB_3"
-        Me.RIB_3.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_3.Size = New System.Drawing.Size(40, 18)
         Me.RIB_3.TabIndex = 72
         Me.RIB_3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1443,7 +1443,7 @@ Partial Class Form1
         Me.CAP_3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_3.Location = New System.Drawing.Point(264, 384)
         Me.CAP_3.Name = "CAP_3"
-        Me.CAP_3.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_3.Size = New System.Drawing.Size(40, 18)
         Me.CAP_3.TabIndex = 73
         Me.CAP_3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -1656,7 +1656,7 @@ Partial Class Form1
         Me.Cap_m4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m4.Location = New System.Drawing.Point(304, 408)
         Me.Cap_m4.Name = "Cap_m4"
-        Me.Cap_m4.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m4.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m4.TabIndex = 94
         Me.Cap_m4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m4.Visible = False
@@ -1668,7 +1668,7 @@ Partial Class Form1
         Me.Cap_m2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m2.Location = New System.Drawing.Point(304, 360)
         Me.Cap_m2.Name = "Cap_m2"
-        Me.Cap_m2.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m2.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m2.TabIndex = 93
         Me.Cap_m2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m2.Visible = False
@@ -1680,7 +1680,7 @@ Partial Class Form1
         Me.Cap_m5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m5.Location = New System.Drawing.Point(304, 432)
         Me.Cap_m5.Name = "Cap_m5"
-        Me.Cap_m5.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m5.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m5.TabIndex = 92
         Me.Cap_m5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m5.Visible = False
@@ -1692,7 +1692,7 @@ Partial Class Form1
         Me.Cap_m6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m6.Location = New System.Drawing.Point(304, 456)
         Me.Cap_m6.Name = "Cap_m6"
-        Me.Cap_m6.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m6.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m6.TabIndex = 95
         Me.Cap_m6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m6.Visible = False
@@ -1704,7 +1704,7 @@ Partial Class Form1
         Me.Cap_m7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m7.Location = New System.Drawing.Point(304, 480)
         Me.Cap_m7.Name = "Cap_m7"
-        Me.Cap_m7.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m7.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m7.TabIndex = 91
         Me.Cap_m7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m7.Visible = False
@@ -1716,7 +1716,7 @@ Partial Class Form1
         Me.Cap_m1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m1.Location = New System.Drawing.Point(304, 336)
         Me.Cap_m1.Name = "Cap_m1"
-        Me.Cap_m1.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m1.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m1.TabIndex = 89
         Me.Cap_m1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m1.Visible = False
@@ -1728,7 +1728,7 @@ Partial Class Form1
         Me.Cap_m3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m3.Location = New System.Drawing.Point(304, 384)
         Me.Cap_m3.Name = "Cap_m3"
-        Me.Cap_m3.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m3.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m3.TabIndex = 90
         Me.Cap_m3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m3.Visible = False
@@ -1798,7 +1798,7 @@ Partial Class Form1
         Me.TIR4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR4.Location = New System.Drawing.Point(352, 408)
         Me.TIR4.Name = "TIR4"
-        Me.TIR4.Size = New System.Drawing.Size(40, 16)
+        Me.TIR4.Size = New System.Drawing.Size(40, 18)
         Me.TIR4.TabIndex = 107
         Me.TIR4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR4.Visible = False
@@ -1810,7 +1810,7 @@ Partial Class Form1
         Me.TIR2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR2.Location = New System.Drawing.Point(352, 360)
         Me.TIR2.Name = "TIR2"
-        Me.TIR2.Size = New System.Drawing.Size(40, 16)
+        Me.TIR2.Size = New System.Drawing.Size(40, 18)
         Me.TIR2.TabIndex = 106
         Me.TIR2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR2.Visible = False
@@ -1822,7 +1822,7 @@ Partial Class Form1
         Me.TIR5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR5.Location = New System.Drawing.Point(352, 432)
         Me.TIR5.Name = "TIR5"
-        Me.TIR5.Size = New System.Drawing.Size(40, 16)
+        Me.TIR5.Size = New System.Drawing.Size(40, 18)
         Me.TIR5.TabIndex = 105
         Me.TIR5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR5.Visible = False
@@ -1834,7 +1834,7 @@ Partial Class Form1
         Me.TIR6.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR6.Location = New System.Drawing.Point(352, 456)
         Me.TIR6.Name = "TIR6"
-        Me.TIR6.Size = New System.Drawing.Size(40, 16)
+        Me.TIR6.Size = New System.Drawing.Size(40, 18)
         Me.TIR6.TabIndex = 108
         Me.TIR6.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR6.Visible = False
@@ -1846,7 +1846,7 @@ Partial Class Form1
         Me.TIR7.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR7.Location = New System.Drawing.Point(352, 480)
         Me.TIR7.Name = "TIR7"
-        Me.TIR7.Size = New System.Drawing.Size(40, 16)
+        Me.TIR7.Size = New System.Drawing.Size(40, 18)
         Me.TIR7.TabIndex = 104
         Me.TIR7.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR7.Visible = False
@@ -1858,7 +1858,7 @@ Partial Class Form1
         Me.TIR1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR1.Location = New System.Drawing.Point(352, 336)
         Me.TIR1.Name = "TIR1"
-        Me.TIR1.Size = New System.Drawing.Size(40, 16)
+        Me.TIR1.Size = New System.Drawing.Size(40, 18)
         Me.TIR1.TabIndex = 102
         Me.TIR1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR1.Visible = False
@@ -1870,7 +1870,7 @@ Partial Class Form1
         Me.TIR3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR3.Location = New System.Drawing.Point(352, 384)
         Me.TIR3.Name = "TIR3"
-        Me.TIR3.Size = New System.Drawing.Size(40, 16)
+        Me.TIR3.Size = New System.Drawing.Size(40, 18)
         Me.TIR3.TabIndex = 103
         Me.TIR3.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR3.Visible = False
@@ -2949,7 +2949,7 @@ Partial Class Form1
         Me.SCIV_8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_8.Location = New System.Drawing.Point(184, 502)
         Me.SCIV_8.Name = "SCIV_8"
-        Me.SCIV_8.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_8.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_8.TabIndex = 70
         Me.SCIV_8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -2960,7 +2960,7 @@ Partial Class Form1
         Me.CAP_8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_8.Location = New System.Drawing.Point(264, 502)
         Me.CAP_8.Name = "CAP_8"
-        Me.CAP_8.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_8.Size = New System.Drawing.Size(40, 18)
         Me.CAP_8.TabIndex = 77
         Me.CAP_8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -2971,7 +2971,7 @@ Partial Class Form1
         Me.RIB_8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_8.Location = New System.Drawing.Point(224, 502)
         Me.RIB_8.Name = "RIB_8"
-        Me.RIB_8.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_8.Size = New System.Drawing.Size(40, 18)
         Me.RIB_8.TabIndex = 84
         Me.RIB_8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -2982,7 +2982,7 @@ Partial Class Form1
         Me.Cap_m8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m8.Location = New System.Drawing.Point(304, 502)
         Me.Cap_m8.Name = "Cap_m8"
-        Me.Cap_m8.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m8.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m8.TabIndex = 91
         Me.Cap_m8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m8.Visible = False
@@ -2994,7 +2994,7 @@ Partial Class Form1
         Me.TIR8.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR8.Location = New System.Drawing.Point(352, 502)
         Me.TIR8.Name = "TIR8"
-        Me.TIR8.Size = New System.Drawing.Size(40, 16)
+        Me.TIR8.Size = New System.Drawing.Size(40, 18)
         Me.TIR8.TabIndex = 104
         Me.TIR8.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR8.Visible = False
@@ -3006,7 +3006,7 @@ Partial Class Form1
         Me.SCIV_9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.SCIV_9.Location = New System.Drawing.Point(184, 526)
         Me.SCIV_9.Name = "SCIV_9"
-        Me.SCIV_9.Size = New System.Drawing.Size(40, 16)
+        Me.SCIV_9.Size = New System.Drawing.Size(40, 18)
         Me.SCIV_9.TabIndex = 70
         Me.SCIV_9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -3017,7 +3017,7 @@ Partial Class Form1
         Me.CAP_9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CAP_9.Location = New System.Drawing.Point(264, 526)
         Me.CAP_9.Name = "CAP_9"
-        Me.CAP_9.Size = New System.Drawing.Size(40, 16)
+        Me.CAP_9.Size = New System.Drawing.Size(40, 18)
         Me.CAP_9.TabIndex = 77
         Me.CAP_9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -3028,7 +3028,7 @@ Partial Class Form1
         Me.RIB_9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.RIB_9.Location = New System.Drawing.Point(224, 526)
         Me.RIB_9.Name = "RIB_9"
-        Me.RIB_9.Size = New System.Drawing.Size(40, 16)
+        Me.RIB_9.Size = New System.Drawing.Size(40, 18)
         Me.RIB_9.TabIndex = 84
         Me.RIB_9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
@@ -3039,7 +3039,7 @@ Partial Class Form1
         Me.Cap_m9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Cap_m9.Location = New System.Drawing.Point(304, 526)
         Me.Cap_m9.Name = "Cap_m9"
-        Me.Cap_m9.Size = New System.Drawing.Size(40, 16)
+        Me.Cap_m9.Size = New System.Drawing.Size(40, 18)
         Me.Cap_m9.TabIndex = 91
         Me.Cap_m9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.Cap_m9.Visible = False
@@ -3051,7 +3051,7 @@ Partial Class Form1
         Me.TIR9.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.TIR9.Location = New System.Drawing.Point(352, 526)
         Me.TIR9.Name = "TIR9"
-        Me.TIR9.Size = New System.Drawing.Size(40, 16)
+        Me.TIR9.Size = New System.Drawing.Size(40, 18)
         Me.TIR9.TabIndex = 104
         Me.TIR9.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.TIR9.Visible = False

@@ -42,7 +42,7 @@ Partial Class FormAbout
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label2.Location = New System.Drawing.Point(227, 45)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(237, 13)
+        Me.Label2.Size = New System.Drawing.Size(237, 18)
         Me.Label2.TabIndex = 1
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
