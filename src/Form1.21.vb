@@ -276,7 +276,12 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 If Comb8.Checked Then NC = 8
                 If Comb9.Checked Then NC = 9
                 If Calcolato = 1 And Modalita_Gstab = False And NC > 0 And NC <= N_Comb Then
-                    Disegna_Diagrammi_Combinazione(g, myPen, fnt, NC, u_forza, u_press, px, py)
+                    ' While a re-solve waits on its prompt (MNT, C.A.), the arrays may still be
+                    ' sized for another cut of the wall: the diagrams wait for the next paint.
+                    Try
+                        Disegna_Diagrammi_Combinazione(g, myPen, fnt, NC, u_forza, u_press, px, py)
+                    Catch ex As IndexOutOfRangeException
+                    End Try
                 End If
             End If
 
