@@ -230,6 +230,7 @@ Public Class Form2
         DT1.Rows(j).Delete()
         DT1.Rows(0).AcceptChanges()
         Numnp(N_materiale) = Numnp(N_materiale) - 1
+        DataGrid1_CurrentCellChanged(sender, e)
         Label4.Text = "N. Punti = " + Str(Numnp(N_materiale))
     End Sub
 
@@ -284,6 +285,11 @@ Public Class Form2
     End Sub
 
     Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
+
+        ' The grid also moves its current cell by itself while DT1 is being refilled (DT1.Clear,
+        ' then Carica_Coord adds the rows one by one); until all the points are back, the rows
+        ' read below are missing, so that move is skipped.
+        If DT1.Rows.Count < Numnp(N_materiale) Then Exit Sub
 
         ' For material 1, points 1 and 2 form the foundation line, so point 1 is forced to (0,0)
         ' and point 2 to y=0 on every cell move.
