@@ -134,15 +134,17 @@ Partial Public Class Form1
             Comb_Description(8) = NC_Descrizioni(12)
             Comb_Description(9) = NC_Descrizioni(13)
 
-            ' Combinations 8 and 9 exist only with active thrust (Spinte_ko = 0).
-            Comb8.Visible = (Spinte_ko = 0)
-            SCIV_8.Visible = (Spinte_ko = 0)
-            RIB_8.Visible = (Spinte_ko = 0)
-            CAP_8.Visible = (Spinte_ko = 0)
-            Comb9.Visible = (Spinte_ko = 0)
-            SCIV_9.Visible = (Spinte_ko = 0)
-            RIB_9.Visible = (Spinte_ko = 0)
-            CAP_9.Visible = (Spinte_ko = 0)
+            ' Combinations 8 and 9 exist only with active thrust (Spinte_ko = 0), and global
+            ' stability, which runs combinations 1 to 7 only, has no results for them.
+            Dim Righe_8_9 As Boolean = (Spinte_ko = 0) And Not (Modalita_Gstab Or Input_Gstab)
+            Comb8.Visible = Righe_8_9
+            SCIV_8.Visible = Righe_8_9
+            RIB_8.Visible = Righe_8_9
+            CAP_8.Visible = Righe_8_9
+            Comb9.Visible = Righe_8_9
+            SCIV_9.Visible = Righe_8_9
+            RIB_9.Visible = Righe_8_9
+            CAP_9.Visible = Righe_8_9
         End If
 
         Comb1.Text = Comb_Description(1)

@@ -1452,7 +1452,7 @@ Partial Class Form1
         Me.Label_Cap1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label_Cap1.Location = New System.Drawing.Point(264, 320)
         Me.Label_Cap1.Name = "Label_Cap1"
-        Me.Label_Cap1.Size = New System.Drawing.Size(40, 16)
+        Me.Label_Cap1.Size = New System.Drawing.Size(40, 17)
         Me.Label_Cap1.TabIndex = 66
         Me.Label_Cap1.Text = "Cap"
         Me.Label_Cap1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1462,7 +1462,7 @@ Partial Class Form1
         Me.Label18.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label18.Location = New System.Drawing.Point(184, 320)
         Me.Label18.Name = "Label18"
-        Me.Label18.Size = New System.Drawing.Size(40, 16)
+        Me.Label18.Size = New System.Drawing.Size(40, 17)
         Me.Label18.TabIndex = 65
         Me.Label18.Text = "Sciv"
         Me.Label18.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1472,7 +1472,7 @@ Partial Class Form1
         Me.Label19.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label19.Location = New System.Drawing.Point(224, 320)
         Me.Label19.Name = "Label19"
-        Me.Label19.Size = New System.Drawing.Size(40, 16)
+        Me.Label19.Size = New System.Drawing.Size(40, 17)
         Me.Label19.TabIndex = 64
         Me.Label19.Text = "Rib"
         Me.Label19.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1525,7 +1525,7 @@ Partial Class Form1
         Me.Label_Cap4.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label_Cap4.Location = New System.Drawing.Point(216, 586)
         Me.Label_Cap4.Name = "Label_Cap4"
-        Me.Label_Cap4.Size = New System.Drawing.Size(56, 16)
+        Me.Label_Cap4.Size = New System.Drawing.Size(56, 17)
         Me.Label_Cap4.TabIndex = 66
         Me.Label_Cap4.Text = "Cap"
         Me.Label_Cap4.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1535,7 +1535,7 @@ Partial Class Form1
         Me.Label25.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label25.Location = New System.Drawing.Point(104, 586)
         Me.Label25.Name = "Label25"
-        Me.Label25.Size = New System.Drawing.Size(56, 16)
+        Me.Label25.Size = New System.Drawing.Size(56, 17)
         Me.Label25.TabIndex = 65
         Me.Label25.Text = "Sciv"
         Me.Label25.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1545,7 +1545,7 @@ Partial Class Form1
         Me.Label26.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label26.Location = New System.Drawing.Point(160, 586)
         Me.Label26.Name = "Label26"
-        Me.Label26.Size = New System.Drawing.Size(56, 16)
+        Me.Label26.Size = New System.Drawing.Size(56, 17)
         Me.Label26.TabIndex = 64
         Me.Label26.Text = "Rib"
         Me.Label26.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1738,7 +1738,7 @@ Partial Class Form1
         Me.Label_Cap2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label_Cap2.Location = New System.Drawing.Point(304, 320)
         Me.Label_Cap2.Name = "Label_Cap2"
-        Me.Label_Cap2.Size = New System.Drawing.Size(40, 16)
+        Me.Label_Cap2.Size = New System.Drawing.Size(40, 17)
         Me.Label_Cap2.TabIndex = 88
         Me.Label_Cap2.Text = "P_m"
         Me.Label_Cap2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1761,7 +1761,7 @@ Partial Class Form1
         Me.Label_Cap5.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label_Cap5.Location = New System.Drawing.Point(272, 586)
         Me.Label_Cap5.Name = "Label_Cap5"
-        Me.Label_Cap5.Size = New System.Drawing.Size(56, 16)
+        Me.Label_Cap5.Size = New System.Drawing.Size(56, 17)
         Me.Label_Cap5.TabIndex = 96
         Me.Label_Cap5.Text = "P_m"
         Me.Label_Cap5.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1880,7 +1880,7 @@ Partial Class Form1
         Me.Label_TIR0.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label_TIR0.Location = New System.Drawing.Point(352, 320)
         Me.Label_TIR0.Name = "Label_TIR0"
-        Me.Label_TIR0.Size = New System.Drawing.Size(40, 16)
+        Me.Label_TIR0.Size = New System.Drawing.Size(40, 17)
         Me.Label_TIR0.TabIndex = 101
         Me.Label_TIR0.Text = "Tir"
         Me.Label_TIR0.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -1903,7 +1903,7 @@ Partial Class Form1
         Me.Label_TIR.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label_TIR.Location = New System.Drawing.Point(336, 586)
         Me.Label_TIR.Name = "Label_TIR"
-        Me.Label_TIR.Size = New System.Drawing.Size(56, 16)
+        Me.Label_TIR.Size = New System.Drawing.Size(56, 17)
         Me.Label_TIR.TabIndex = 109
         Me.Label_TIR.Text = "Tir"
         Me.Label_TIR.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
