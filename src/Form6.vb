@@ -616,8 +616,9 @@ Public Class Form6
 #Region "DataMenu"
 
     ''' <summary>
-    ''' Removes the grid's current row. Num_FX is decremented directly rather than recounted. The
-    ''' arrays are not shifted here; they are refilled from the table on the next cell change.
+    ''' Removes the grid's current row. Num_FX is decremented directly, then the cell-change
+    ''' handler recounts it and refills the arrays from the table, so the rows after the removed
+    ''' one move up at once.
     ''' </summary>
     Private Sub MenuX2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuX2.Click
         Dim Riga_Corrente As Integer
@@ -625,6 +626,7 @@ Public Class Form6
         Riga_Corrente = DataGridX.CurrentRowIndex()
         DTFx.Rows(Riga_Corrente).Delete()
         Num_FX = Num_FX - 1
+        DataGridX_CurrentCellChanged(sender, e)
         DataGridX.CaptionText = ("N. Forze X = " & Str(Num_FX))
         FX_max = 0
         Calcola_Limiti()
@@ -637,6 +639,7 @@ Public Class Form6
         Riga_Corrente = DataGridY.CurrentRowIndex()
         DTFy.Rows(Riga_Corrente).Delete()
         Num_FY = Num_FY - 1
+        DataGridY_CurrentCellChanged(sender, e)
         DataGridY.CaptionText = ("N. Forze Y = " & Str(Num_FY))
         FY_max = 0
         Calcola_Limiti()
@@ -649,6 +652,7 @@ Public Class Form6
         Riga_Corrente = DataGridC.CurrentRowIndex()
         DTCe.Rows(Riga_Corrente).Delete()
         Num_Ce = Num_Ce - 1
+        DataGridC_CurrentCellChanged(sender, e)
         DataGridC.CaptionText = ("N. Coppie = " & Str(Num_Ce))
         Ce_max = 0
         Calcola_Limiti()

@@ -76,14 +76,23 @@ Public Module Ui
         Return Esegui(Function() Application.OpenForms.OfType(Of T)().ToList())
     End Function
 
-    ''' <summary>The main window, created and shown once as Main shows it, so Form1_Load has run.</summary>
+    ''' <summary>
+    ''' The main window, created and shown once as Main shows it, so Form1_Load has run. Each call
+    ''' brings it to the front and waits until it is the active window, as it is when a user
+    ''' clicks its menus: some handlers read Form.ActiveForm.
+    ''' </summary>
     Public Function Principale() As Form1
         Return Esegui(Function()
                           If finestra Is Nothing Then
                               finestra = New Form1()
                               finestra.Show()
-                              Application.DoEvents()
                           End If
+                          finestra.Activate()
+                          Dim limite = DateTime.Now.AddSeconds(5)
+                          Do
+                              Application.DoEvents()
+                              Thread.Sleep(10)
+                          Loop Until Form.ActiveForm Is finestra OrElse DateTime.Now > limite
                           Return finestra
                       End Function)
     End Function
