@@ -12,38 +12,7 @@ Partial Module Module4_Dettagli
 
         Dim s As String
         Dim St As String
-        Dim img, t, Indice_Segm As Integer
-        Dim fA(8) As Single
-        Dim kV, kH, fVp, fVn, fq As Single
-        Dim Fz, Mr, Ms, M1, MI As Single
-        Dim Fav As String
-        Dim Tot_V, Tot_H, Tot_Mr, Tot_Ms As Single
-        Dim Fx_s, Fy_s, Px_s, Py_s, Ft_s As Single
-        Dim x_min_sovra, x_max_sovra, larg_Sovra, x_baric_sovra, y_baric_sovra, Q_sovra As Single
-
-        ' Combinations 1 to 3 take the A1, A2 and EQU factor sets with no seismic terms. The
-        ' others take the CSI2 factors, with k_sism (RIB_k_sism for 8 and 9); 4, 6 and 8 scale
-        ' downward loads by (1 - kv), 5, 7 and 9 by (1 + kv), and upward loads the other way.
-        If NC = 1 Then
-            fA(1) = A1_1 : fA(2) = A1_2 : fA(3) = A1_3 : fA(4) = A1_4
-            fA(5) = A1_5 : fA(6) = A1_6 : fA(7) = A1_7 : fA(8) = A1_8
-        End If
-        If NC = 2 Then
-            fA(1) = A2_1 : fA(2) = A2_2 : fA(3) = A2_3 : fA(4) = A2_4
-            fA(5) = A2_5 : fA(6) = A2_6 : fA(7) = A2_7 : fA(8) = A2_8
-        End If
-        If NC = 3 Then
-            fA(1) = EQU_1 : fA(2) = EQU_2 : fA(3) = EQU_3 : fA(4) = EQU_4
-            fA(5) = EQU_5 : fA(6) = EQU_6 : fA(7) = EQU_7 : fA(8) = EQU_8
-        End If
-        kV = 0 : kH = 0
-        If NC >= 4 And NC <= 7 Then kV = k_sism_V : kH = k_sism_H
-        If NC = 8 Or NC = 9 Then kV = RIB_k_sism_V : kH = RIB_k_sism_H
-        fVp = 1 : fVn = 1
-        If NC = 4 Or NC = 6 Or NC = 8 Then fVp = 1 - kV : fVn = 1 + kV
-        If NC = 5 Or NC = 7 Or NC = 9 Then fVp = 1 + kV : fVn = 1 - kV
-
-        Tot_V = 0 : Tot_H = 0 : Tot_Mr = 0 : Tot_Ms = 0
+        Dim Tot_V, Tot_H, Tot_Mr, Tot_Ms, Nota_Mr As Single
 
         s = ""
         s = s & vbCrLf
@@ -52,391 +21,7 @@ Partial Module Module4_Dettagli
         s = s & "==============================================================" & vbCrLf
         s = s & vbCrLf
         s = s & Scrivi_Intest_record()
-
-        'Pesi propri del muro
-        For img = 1 To Nummat
-            If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
-            Mr = 0 : Ms = 0
-            If Peso_mat(img) * Xg_mat(img) < 0 Then
-                For t = 1 To 4
-                    If Tipo_Mat(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = CSI2(t)
-                    End If
-                Next t
-                M1 = Peso_mat(img) * fVp * Xg_mat(img) * Fz
-                Tot_Mr = Tot_Mr - M1
-                Mr = -M1
-                Fav = "Sfav"
-            Else
-                For t = 1 To 4
-                    If Tipo_Mat(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = CSI2(t)
-                        End If
-                    End If
-                Next t
-                Ms = Peso_mat(img) * fVp * Xg_mat(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            ' Horizontal inertia of the weight; zero in combinations 1 to 3.
-            MI = Peso_mat(img) * kH * Yg_mat(img) * Fz
-            Tot_Mr = Tot_Mr + MI
-            Tot_V = Tot_V + Peso_mat(img) * fVp * Fz
-            Tot_H = Tot_H + Peso_mat(img) * kH * Fz
-            s = s & Scrivi_Record(LSet("Muro: Mat. n." & Format(img, "00"), 27), Tipo_Mat(img), Fav, Peso_mat(img), Fz, Peso_mat(img) * fVp * Fz, Peso_mat(img) * kH * Fz, Xg_mat(img), Yg_mat(img), Mr + MI, Ms)
-        Next img
-
-        'Terreno sulla fondazione (primo tipo di azione)
-        For img = 1 To Num_Aree_Terreno
-            If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
-            Mr = 0 : Ms = 0
-            If Massa_Terreno(img) * Xg_massa_Terreno(img) < 0 Then
-                If NC < 4 Then Fz = fA(2)
-                M1 = Massa_Terreno(img) * fVp * Xg_massa_Terreno(img) * Fz
-                Tot_Mr = Tot_Mr - M1
-                Mr = -M1
-                Fav = "Sfav"
-            Else
-                If NC < 4 Then Fz = fA(1)
-                Ms = Massa_Terreno(img) * fVp * Xg_massa_Terreno(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            MI = Massa_Terreno(img) * kH * Yg_Massa_Terreno(img) * Fz
-            Tot_Mr = Tot_Mr + MI
-            Tot_V = Tot_V + Massa_Terreno(img) * fVp * Fz
-            Tot_H = Tot_H + Massa_Terreno(img) * kH * Fz
-            s = s & Scrivi_Record(LSet("Terreno monte: Area n." & Format(img, "00"), 27), Tipo_Forza(1), Fav, Massa_Terreno(img), Fz, Massa_Terreno(img) * fVp * Fz, Massa_Terreno(img) * kH * Fz, Xg_massa_Terreno(img), Yg_Massa_Terreno(img), Mr + MI, Ms)
-        Next img
-
-        'Terreno anteriore sulla fondazione
-        If Numstrati_Ant > 0 Then
-            If (Considera_Terreno_Anteriore And Considera_Terreno_Su_Fondazione) And Num_Aree_TerrenoA > 0 Then
-                For img = 1 To Num_Aree_TerrenoA
-                    If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
-                    Mr = 0 : Ms = 0
-                    If Massa_TerrenoA(img) * Xg_massa_TerrenoA(img) < 0 Then
-                        If NC < 4 Then Fz = fA(2)
-                        M1 = Massa_TerrenoA(img) * fVp * Xg_massa_TerrenoA(img) * Fz
-                        Tot_Mr = Tot_Mr - M1
-                        Mr = -M1
-                        Fav = "Sfav"
-                    Else
-                        If NC < 4 Then Fz = fA(1)
-                        Ms = Massa_TerrenoA(img) * fVp * Xg_massa_TerrenoA(img) * Fz
-                        Tot_Ms = Tot_Ms + Ms
-                        Fav = "Fav "
-                    End If
-                    MI = Massa_TerrenoA(img) * kH * Yg_Massa_TerrenoA(img) * Fz
-                    Tot_Mr = Tot_Mr + MI
-                    Tot_V = Tot_V + Massa_TerrenoA(img) * fVp * Fz
-                    Tot_H = Tot_H + Massa_TerrenoA(img) * kH * Fz
-                    s = s & Scrivi_Record(LSet("Terreno valle: Area n." & Format(img, "00"), 27), Tipo_Forza(1), Fav, Massa_TerrenoA(img), Fz, Massa_TerrenoA(img) * fVp * Fz, Massa_TerrenoA(img) * kH * Fz, Xg_massa_TerrenoA(img), Yg_Massa_TerrenoA(img), Mr + MI, Ms)
-                Next img
-            End If
-        End If
-
-        'Sovraccarico a monte
-        If Sovra <> 0 Then
-            x_min_sovra = Xt_tot + x1_Sovra
-            x_max_sovra = Xt_tot + x2_Sovra
-            If x_min_sovra < x2_Segm(N_Segmenti) Then
-                If x_max_sovra >= x2_Segm(N_Segmenti) Then x_max_sovra = x2_Segm(N_Segmenti)
-                larg_Sovra = x_max_sovra - x_min_sovra
-                x_baric_sovra = (x_max_sovra + x_min_sovra) / 2
-                y_baric_sovra = Ht_tot + (x_baric_sovra - Xt_tot) * Math.Tan(Alpha_Strato(Numstrati) * Math.PI / 180)
-                Q_sovra = larg_Sovra * Sovra
-                If Q_sovra >= 0 Then fq = fVp Else fq = fVn
-                If NC < 4 Then Fz = fA(5) Else Fz = CSI2(3)
-                Mr = 0 : Ms = 0
-                If Q_sovra * x_baric_sovra < 0 Then
-                    For t = 1 To 4
-                        If Tipo_Sovra = Tipo_Forza(t) Then
-                            If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_Sovra
-                        End If
-                    Next t
-                    M1 = Q_sovra * fq * x_baric_sovra * Fz
-                    Tot_Mr = Tot_Mr - M1
-                    Mr = -M1
-                    Fav = "Sfav"
-                Else
-                    For t = 1 To 4
-                        If Tipo_Sovra = Tipo_Forza(t) Then
-                            If NC < 4 Then
-                                Fz = fA(2 * t - 1)
-                            Else
-                                If t = 3 Then Fz = 0 Else Fz = Csi2_Sovra
-                            End If
-                        End If
-                    Next t
-                    Ms = Q_sovra * fq * x_baric_sovra * Fz
-                    Tot_Ms = Tot_Ms + Ms
-                    Fav = "Fav "
-                End If
-                MI = Math.Abs(Q_sovra) * kH * y_baric_sovra * Fz
-                Tot_Mr = Tot_Mr + MI
-                Tot_V = Tot_V + Q_sovra * fq * Fz
-                Tot_H = Tot_H + Math.Abs(Q_sovra) * kH * Fz
-                s = s & Scrivi_Record(LSet("Sovraccarico monte", 27), Tipo_Sovra, Fav, Q_sovra, Fz, Q_sovra * fq * Fz, Math.Abs(Q_sovra) * kH * Fz, x_baric_sovra, y_baric_sovra, Mr + MI, Ms)
-            End If
-        End If
-
-        'Sovraccarico a valle
-        If QValle <> 0 Then
-            If Considera_Terreno_Anteriore And Considera_Terreno_Su_Fondazione Then
-                x_min_sovra = XmaxPassiva
-                x_max_sovra = X_Intersect
-                larg_Sovra = x_max_sovra - x_min_sovra
-                ' A strip narrower than Tolleranza is left out, as in Calcola_Risultanti.
-                If larg_Sovra >= Tolleranza Then
-                    Q_sovra = larg_Sovra * QValle
-                    x_baric_sovra = (x_max_sovra + x_min_sovra) / 2
-                    y_baric_sovra = Y_Intersect + (X_Intersect - x_baric_sovra) * Math.Tan(Alpha_Strato_Ant(Numstrati_Ant) * Math.PI / 180)
-                    If Q_sovra >= 0 Then fq = fVp Else fq = fVn
-                    If NC < 4 Then Fz = fA(5) Else Fz = CSI2(3)
-                    Mr = 0 : Ms = 0
-                    If Q_sovra * x_baric_sovra < 0 Then
-                        For t = 1 To 4
-                            If Tipo_QValle = Tipo_Forza(t) Then
-                                If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_QValle
-                            End If
-                        Next t
-                        M1 = Q_sovra * fq * x_baric_sovra * Fz
-                        Tot_Mr = Tot_Mr - M1
-                        Mr = -M1
-                        Fav = "Sfav"
-                    Else
-                        For t = 1 To 4
-                            If Tipo_QValle = Tipo_Forza(t) Then
-                                If NC < 4 Then
-                                    Fz = fA(2 * t - 1)
-                                Else
-                                    If t = 3 Then Fz = 0 Else Fz = Csi2_QValle
-                                End If
-                            End If
-                        Next t
-                        Ms = Q_sovra * fq * x_baric_sovra * Fz
-                        Tot_Ms = Tot_Ms + Ms
-                        Fav = "Fav "
-                    End If
-                    MI = Math.Abs(Q_sovra) * kH * y_baric_sovra * Fz
-                    Tot_Mr = Tot_Mr + MI
-                    Tot_V = Tot_V + Q_sovra * fq * Fz
-                    Tot_H = Tot_H + Math.Abs(Q_sovra) * kH * Fz
-                    s = s & Scrivi_Record(LSet("Sovraccarico valle", 27), Tipo_QValle, Fav, Q_sovra, Fz, Q_sovra * fq * Fz, Math.Abs(Q_sovra) * kH * Fz, x_baric_sovra, y_baric_sovra, Mr + MI, Ms)
-                End If
-            End If
-        End If
-
-        'Spinta delle terre (gia' di combinazione)
-        For Indice_Segm = 1 To N_Segmenti
-            If NC < 4 Then
-                Ft_s = S_Stat_FT(NC, Indice_Segm) : Fx_s = S_Stat_FX(NC, Indice_Segm) : Fy_s = S_Stat_FY(NC, Indice_Segm)
-                Px_s = S_Stat_Px(NC, Indice_Segm) : Py_s = S_Stat_Py(NC, Indice_Segm)
-            ElseIf NC < 8 Then
-                Ft_s = S_Sism_FT(NC, Indice_Segm) : Fx_s = S_Sism_FX(NC, Indice_Segm) : Fy_s = S_Sism_FY(NC, Indice_Segm)
-                Px_s = S_Sism_Px(NC, Indice_Segm) : Py_s = S_Sism_Py(NC, Indice_Segm)
-            Else
-                Ft_s = RIB_S_Sism_FT(NC, Indice_Segm) : Fx_s = RIB_S_Sism_FX(NC, Indice_Segm) : Fy_s = RIB_S_Sism_FY(NC, Indice_Segm)
-                Px_s = RIB_S_Sism_Px(NC, Indice_Segm) : Py_s = RIB_S_Sism_Py(NC, Indice_Segm)
-            End If
-            Tot_H = Tot_H + Fx_s
-            Tot_V = Tot_V + Fy_s
-            Tot_Mr = Tot_Mr + Fx_s * Py_s
-            Tot_Mr = Tot_Mr - Fy_s * Px_s
-            s = s & Scrivi_Record(LSet("Spinta terreno: Segm. n." & Format(Indice_Segm, "00"), 27), "", "    ", Ft_s, 1, Fy_s, Fx_s, Px_s, Py_s, Fx_s * Py_s - Fy_s * Px_s, 0)
-        Next Indice_Segm
-
-        'Resistenza passiva del terreno anteriore
-        If Numstrati_Ant > 0 And Spinte_ko = 1 And Considera_Resistenza_Passiva = True And Considera_Terreno_Anteriore = True Then
-            For Indice_Segm = 1 To Nro_SegmA
-                If Considera_Terreno_Su_Fondazione = False And y1_SegmA(Indice_Segm) >= YmaxPassiva - Tolleranza Then Continue For
-                If NC < 4 Then
-                    Ft_s = SV_Stat_FT(NC, Indice_Segm) : Fx_s = SV_Stat_FX(NC, Indice_Segm) : Fy_s = SV_Stat_FY(NC, Indice_Segm)
-                    Px_s = SV_Stat_Px(NC, Indice_Segm) : Py_s = SV_Stat_Py(NC, Indice_Segm)
-                ElseIf NC < 8 Then
-                    Ft_s = SV_Sism_FT(NC, Indice_Segm) : Fx_s = SV_Sism_FX(NC, Indice_Segm) : Fy_s = SV_Sism_FY(NC, Indice_Segm)
-                    Px_s = SV_Sism_Px(NC, Indice_Segm) : Py_s = SV_Sism_Py(NC, Indice_Segm)
-                Else
-                    Ft_s = RIB_SV_Sism_FT(NC, Indice_Segm) : Fx_s = RIB_SV_Sism_FX(NC, Indice_Segm) : Fy_s = RIB_SV_Sism_FY(NC, Indice_Segm)
-                    Px_s = RIB_SV_Sism_Px(NC, Indice_Segm) : Py_s = RIB_SV_Sism_Py(NC, Indice_Segm)
-                End If
-                Tot_H = Tot_H - Fx_s
-                Tot_V = Tot_V + Fy_s
-                Tot_Ms = Tot_Ms + Fx_s * Py_s
-                Tot_Ms = Tot_Ms + Fy_s * Px_s
-                s = s & Scrivi_Record(LSet("Resist. passiva: Segm. n." & Format(Indice_Segm, "00"), 27), "", "    ", Ft_s, 1, Fy_s, -Fx_s, Px_s, Py_s, 0, Fx_s * Py_s + Fy_s * Px_s)
-            Next Indice_Segm
-        End If
-
-        'Spinta idrostatica a monte (gia' di combinazione)
-        If Hw > 0 Then
-            For Indice_Segm = 1 To Nro_Segmenti_SottoFalda
-                If NC < 8 Then
-                    Ft_s = SW_Tot(NC, Indice_Segm) : Fx_s = SW_FX(NC, Indice_Segm) : Fy_s = SW_FY(NC, Indice_Segm)
-                    Px_s = SW_Px(NC, Indice_Segm) : Py_s = SW_Py(NC, Indice_Segm)
-                Else
-                    Ft_s = RIB_SW_Tot(NC, Indice_Segm) : Fx_s = RIB_SW_FX(NC, Indice_Segm) : Fy_s = RIB_SW_FY(NC, Indice_Segm)
-                    Px_s = RIB_SW_Px(NC, Indice_Segm) : Py_s = RIB_SW_Py(NC, Indice_Segm)
-                End If
-                Tot_H = Tot_H + Fx_s
-                Tot_V = Tot_V + Fy_s
-                Tot_Mr = Tot_Mr + Fx_s * Py_s
-                Tot_Mr = Tot_Mr - Fy_s * Px_s
-                s = s & Scrivi_Record(LSet("Spinta acqua: Segm. n." & Format(Indice_Segm, "00"), 27), "", "    ", Ft_s, 1, Fy_s, Fx_s, Px_s, Py_s, Fx_s * Py_s - Fy_s * Px_s, 0)
-            Next Indice_Segm
-        End If
-
-        'Spinta idrostatica a valle
-        If HwA > 0 Then
-            If NC < 8 Then
-                Ft_s = SWV_Tot(NC) : Fx_s = SWV_FX(NC) : Px_s = SWV_Px(NC) : Py_s = SWV_Py(NC)
-            Else
-                Ft_s = RIB_SWV_Tot(NC) : Fx_s = RIB_SWV_FX(NC) : Px_s = RIB_SWV_Px(NC) : Py_s = RIB_SWV_Py(NC)
-            End If
-            Tot_H = Tot_H - Fx_s
-            Tot_Ms = Tot_Ms + Fx_s * Py_s
-            s = s & Scrivi_Record(LSet("Spinta acqua valle", 27), "", "    ", Ft_s, 1, 0, -Fx_s, Px_s, Py_s, 0, Fx_s * Py_s)
-        End If
-
-        'Sottospinta idrostatica sotto la fondazione
-        If Considera_Sottospinta = 1 Then
-            If Hw > 0 Or HwA > 0 Then
-                Dim SigV_W1_2_valle, SigV_W1_2_monte As Single
-                Dim x_valle, x_monte As Single
-                Dim Sist_W1_2, y_Sist_W1_2, my_W1_2 As Single
-
-                x_valle = X(1, 1)
-                x_monte = X(1, 2)
-                SigV_W1_2_valle = 0 : SigV_W1_2_monte = 0
-                If NC < 8 Then
-                    If HwA > 0 Then SigV_W1_2_valle = SigV_W1_Stat(NC)
-                    If Hw > 0 Then SigV_W1_2_monte = Sig_W1_Stat(NC, 1)
-                Else
-                    If HwA > 0 Then SigV_W1_2_valle = RIB_SigV_W1_Stat(NC)
-                    If Hw > 0 Then SigV_W1_2_monte = RIB_Sig_W1_Stat(NC, 1)
-                End If
-                Sist_W1_2 = 0.5 * (SigV_W1_2_valle + SigV_W1_2_monte) * (x_monte - x_valle)
-                my_W1_2 = 0.5 * SigV_W1_2_valle * (x_monte - x_valle) ^ 2
-                my_W1_2 = my_W1_2 + 0.5 * (SigV_W1_2_monte - SigV_W1_2_valle) * (x_monte - x_valle) * 2 / 3 * (x_monte - x_valle)
-                y_Sist_W1_2 = my_W1_2 / Sist_W1_2
-                Tot_V = Tot_V - Sist_W1_2
-                Tot_Mr = Tot_Mr + Sist_W1_2 * y_Sist_W1_2
-                s = s & Scrivi_Record(LSet("Sottospinta fondazione", 27), "", "    ", Sist_W1_2, 1, -Sist_W1_2, 0, y_Sist_W1_2, 0, Sist_W1_2 * y_Sist_W1_2, 0)
-            End If
-        End If
-
-        'Forze orizzontali esterne
-        For img = 1 To Num_FX
-            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
-            Mr = 0 : Ms = 0 : Fav = "    "
-            If (FX(img) * y_FX(img) < 0) Or (FX(img) * y_FX(img) = 0 And FX(img) < 0) Then
-                For t = 1 To 4
-                    If Tipo_FX(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_FX(img)
-                    End If
-                Next t
-                Mr = -(FX(img) * y_FX(img) * Fz)
-                Tot_Mr = Tot_Mr - FX(img) * y_FX(img) * Fz
-                Fav = "Sfav"
-            End If
-            If (FX(img) * y_FX(img) > 0 Or FX(img) * y_FX(img) = 0 And FX(img) > 0) Then
-                For t = 1 To 4
-                    If Tipo_FX(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = Csi2_FX(img)
-                        End If
-                    End If
-                Next t
-                Ms = FX(img) * y_FX(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            Tot_H = Tot_H - FX(img) * Fz
-            s = s & Scrivi_Record(LSet("Forza Fx n." & Format(img, "00"), 27), Tipo_FX(img), Fav, FX(img), Fz, 0, -FX(img) * Fz, x_FX(img), y_FX(img), Mr, Ms)
-        Next img
-
-        'Forze verticali esterne
-        For img = 1 To Num_FY
-            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
-            Mr = 0 : Ms = 0 : Fav = "    "
-            If (FY(img) * x_FY(img) > 0 Or FY(img) * x_FY(img) = 0 And FY(img) < 0) Then
-                For t = 1 To 4
-                    If Tipo_FY(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_FY(img)
-                    End If
-                Next t
-                Mr = FY(img) * x_FY(img) * Fz
-                Tot_Mr = Tot_Mr + Mr
-                Fav = "Sfav"
-            End If
-            If (FY(img) * x_FY(img) < 0 Or FY(img) * x_FY(img) = 0 And FY(img) > 0) Then
-                For t = 1 To 4
-                    If Tipo_FY(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = Csi2_FY(img)
-                        End If
-                    End If
-                Next t
-                Ms = -(FY(img) * x_FY(img) * Fz)
-                Tot_Ms = Tot_Ms - FY(img) * x_FY(img) * Fz
-                Fav = "Fav "
-            End If
-            Tot_V = Tot_V - FY(img) * Fz
-            s = s & Scrivi_Record(LSet("Forza Fy n." & Format(img, "00"), 27), Tipo_FY(img), Fav, FY(img), Fz, -FY(img) * Fz, 0, x_FY(img), y_FY(img), Mr, Ms)
-        Next img
-
-        'Coppie esterne
-        For img = 1 To Num_Ce
-            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
-            Mr = 0 : Ms = 0
-            If Ce(img) <= 0 Then
-                For t = 1 To 4
-                    If Tipo_Ce(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_Ce(img)
-                    End If
-                Next t
-                Mr = -(Ce(img) * Fz)
-                Tot_Mr = Tot_Mr - Ce(img) * Fz
-                Fav = "Sfav"
-            Else
-                For t = 1 To 4
-                    If Tipo_Ce(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = Csi2_Ce(img)
-                        End If
-                    End If
-                Next t
-                Ms = Ce(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            s = s & Scrivi_Record(LSet("Coppia Ce n." & Format(img, "00"), 27), Tipo_Ce(img), Fav, Ce(img), Fz, 0, 0, x_Ce(img), y_Ce(img), Mr, Ms)
-        Next img
-
-        ' The anchor pull is folded into the resultants by Calcola_Verifiche after
-        ' Calcola_Risultanti has moved any negative overturning moment, so its row comes last.
-        Dim Nota_Mr As Single
-        Nota_Mr = Tot_Mr
-        If Tot_Mr < 0 Then
-            Tot_Ms = Tot_Ms - Tot_Mr
-            Tot_Mr = 0
-        End If
-        If i_tiranti = 1 Then
-            Tot_H = Tot_H - TIRO_H(NC)
-            Tot_V = Tot_V + TIRO_V(NC)
-            Tot_Ms = Tot_Ms + TIRO_H(NC) * yo_Tir + TIRO_V(NC) * xo_Tir
-            s = s & Scrivi_Record(LSet("Tirante di ancoraggio", 27), "", "    ", TIRO_Tirante(NC), 1, TIRO_V(NC), -TIRO_H(NC), xo_Tir, yo_Tir, 0, TIRO_H(NC) * yo_Tir + TIRO_V(NC) * xo_Tir)
-        End If
+        s = s & Scrivi_Righe_Azioni(NC, 0, 0, Tot_V, Tot_H, Tot_Mr, Tot_Ms, Nota_Mr)
 
         s = s & "-----------------------------------------------------------------------------------------------------------------------" & vbCrLf
         ' The sums sit under the F_Vd, F_Hd, Mrib and Mstab columns of Scrivi_Record.
@@ -1320,17 +905,10 @@ Partial Module Module4_Dettagli
 
         Dim s As String
         Dim St As String
-        Dim img, t, Indice_Segm As Integer
-        Dim fA(8) As Single
-        Dim kV, kH, fVp, fVn, fq As Single
-        Dim Fz, Mr, Ms, M1, MI As Single
-        Dim Fav As String
-        Dim Tot_V, Tot_H, Tot_Mr, Tot_Ms As Single
-        Dim Fx_s, Fy_s, Px_s, Py_s, Ft_s As Single
-        Dim x_min_sovra, x_max_sovra, larg_Sovra, x_baric_sovra, y_baric_sovra, Q_sovra As Single
+        Dim Tot_V, Tot_H, Tot_Mr, Tot_Ms, Mr_Prima As Single
 
         Dim File_Sez As String
-        Dim x1_Cut, x2_Cut, Semi_B, M_sez, M_Tot As Single
+        Dim x1_Cut, x2_Cut, Semi_B, M_Tot As Single
         Dim Larghezza_Sez, Netto_Sez, x_Ris_Sez, Braccio_Sez As Single
 
         ' The cut rewrites the shared model, so the data are saved first and, as in
@@ -1344,30 +922,6 @@ Partial Module Module4_Dettagli
         ' The cut model has its origin at the section end x1_Cut, so the centre is at h/2.
         Semi_B = (x2_Cut - x1_Cut) / 2
 
-        ' Combinations 1 to 3 take the A1, A2 and EQU factor sets with no seismic terms. The
-        ' others take the CSI2 factors, with k_sism (RIB_k_sism for 8 and 9); 4, 6 and 8 scale
-        ' downward loads by (1 - kv), 5, 7 and 9 by (1 + kv), and upward loads the other way.
-        If NC = 1 Then
-            fA(1) = A1_1 : fA(2) = A1_2 : fA(3) = A1_3 : fA(4) = A1_4
-            fA(5) = A1_5 : fA(6) = A1_6 : fA(7) = A1_7 : fA(8) = A1_8
-        End If
-        If NC = 2 Then
-            fA(1) = A2_1 : fA(2) = A2_2 : fA(3) = A2_3 : fA(4) = A2_4
-            fA(5) = A2_5 : fA(6) = A2_6 : fA(7) = A2_7 : fA(8) = A2_8
-        End If
-        If NC = 3 Then
-            fA(1) = EQU_1 : fA(2) = EQU_2 : fA(3) = EQU_3 : fA(4) = EQU_4
-            fA(5) = EQU_5 : fA(6) = EQU_6 : fA(7) = EQU_7 : fA(8) = EQU_8
-        End If
-        kV = 0 : kH = 0
-        If NC >= 4 And NC <= 7 Then kV = k_sism_V : kH = k_sism_H
-        If NC = 8 Or NC = 9 Then kV = RIB_k_sism_V : kH = RIB_k_sism_H
-        fVp = 1 : fVn = 1
-        If NC = 4 Or NC = 6 Or NC = 8 Then fVp = 1 - kV : fVn = 1 + kV
-        If NC = 5 Or NC = 7 Or NC = 9 Then fVp = 1 + kV : fVn = 1 - kV
-
-        Tot_V = 0 : Tot_H = 0 : Tot_Mr = 0 : Tot_Ms = 0
-
         s = ""
         s = s & vbCrLf
         s = s & vbCrLf
@@ -1380,403 +934,7 @@ Partial Module Module4_Dettagli
         If Units = 2 Then s = s & "                                                       [kg]    [-]       [kg]     [kg]    [m]    [m]      [kgm]" & vbCrLf
         If Units = 1 Then s = s & "                                                       [ t]    [-]       [ t]     [ t]    [m]    [m]      [ tm]" & vbCrLf
         s = s & "===============================================================================================================" & vbCrLf
-
-        'Pesi propri del muro
-        For img = 1 To Nummat
-            If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
-            Mr = 0 : Ms = 0
-            If Peso_mat(img) * Xg_mat(img) < 0 Then
-                For t = 1 To 4
-                    If Tipo_Mat(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = CSI2(t)
-                    End If
-                Next t
-                M1 = Peso_mat(img) * fVp * Xg_mat(img) * Fz
-                Tot_Mr = Tot_Mr - M1
-                Mr = -M1
-                Fav = "Sfav"
-            Else
-                For t = 1 To 4
-                    If Tipo_Mat(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = CSI2(t)
-                        End If
-                    End If
-                Next t
-                Ms = Peso_mat(img) * fVp * Xg_mat(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            ' Horizontal inertia of the weight; zero in combinations 1 to 3.
-            MI = Peso_mat(img) * kH * Yg_mat(img) * Fz
-            Tot_Mr = Tot_Mr + MI
-            Tot_V = Tot_V + Peso_mat(img) * fVp * Fz
-            Tot_H = Tot_H + Peso_mat(img) * kH * Fz
-            M_sez = (Peso_mat(img) * fVp * Fz) * Semi_B - ((Ms) - (Mr + MI))
-            s = s & Scrivi_Record1(LSet("Muro: Mat. n." & Format(img, "00"), 27), Tipo_Mat(img), Fav & " ", Peso_mat(img), Fz, Peso_mat(img) * fVp * Fz, Peso_mat(img) * kH * Fz, (Xg_mat(img)) - Semi_B, Yg_mat(img), M_sez)
-        Next img
-
-        'Terreno sulla fondazione (primo tipo di azione)
-        For img = 1 To Num_Aree_Terreno
-            If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
-            Mr = 0 : Ms = 0
-            If Massa_Terreno(img) * Xg_massa_Terreno(img) < 0 Then
-                If NC < 4 Then Fz = fA(2)
-                M1 = Massa_Terreno(img) * fVp * Xg_massa_Terreno(img) * Fz
-                Tot_Mr = Tot_Mr - M1
-                Mr = -M1
-                Fav = "Sfav"
-            Else
-                If NC < 4 Then Fz = fA(1)
-                Ms = Massa_Terreno(img) * fVp * Xg_massa_Terreno(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            MI = Massa_Terreno(img) * kH * Yg_Massa_Terreno(img) * Fz
-            Tot_Mr = Tot_Mr + MI
-            Tot_V = Tot_V + Massa_Terreno(img) * fVp * Fz
-            Tot_H = Tot_H + Massa_Terreno(img) * kH * Fz
-            M_sez = (Massa_Terreno(img) * fVp * Fz) * Semi_B - ((Ms) - (Mr + MI))
-            s = s & Scrivi_Record1(LSet("Terreno monte: Area n." & Format(img, "00"), 27), Tipo_Forza(1), Fav & " ", Massa_Terreno(img), Fz, Massa_Terreno(img) * fVp * Fz, Massa_Terreno(img) * kH * Fz, (Xg_massa_Terreno(img)) - Semi_B, Yg_Massa_Terreno(img), M_sez)
-        Next img
-
-        'Terreno anteriore sulla fondazione
-        If Numstrati_Ant > 0 Then
-            If (Considera_Terreno_Anteriore And Considera_Terreno_Su_Fondazione) And Num_Aree_TerrenoA > 0 Then
-                For img = 1 To Num_Aree_TerrenoA
-                    If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
-                    Mr = 0 : Ms = 0
-                    If Massa_TerrenoA(img) * Xg_massa_TerrenoA(img) < 0 Then
-                        If NC < 4 Then Fz = fA(2)
-                        M1 = Massa_TerrenoA(img) * fVp * Xg_massa_TerrenoA(img) * Fz
-                        Tot_Mr = Tot_Mr - M1
-                        Mr = -M1
-                        Fav = "Sfav"
-                    Else
-                        If NC < 4 Then Fz = fA(1)
-                        Ms = Massa_TerrenoA(img) * fVp * Xg_massa_TerrenoA(img) * Fz
-                        Tot_Ms = Tot_Ms + Ms
-                        Fav = "Fav "
-                    End If
-                    MI = Massa_TerrenoA(img) * kH * Yg_Massa_TerrenoA(img) * Fz
-                    Tot_Mr = Tot_Mr + MI
-                    Tot_V = Tot_V + Massa_TerrenoA(img) * fVp * Fz
-                    Tot_H = Tot_H + Massa_TerrenoA(img) * kH * Fz
-                    M_sez = (Massa_TerrenoA(img) * fVp * Fz) * Semi_B - ((Ms) - (Mr + MI))
-                    s = s & Scrivi_Record1(LSet("Terreno valle: Area n." & Format(img, "00"), 27), Tipo_Forza(1), Fav & " ", Massa_TerrenoA(img), Fz, Massa_TerrenoA(img) * fVp * Fz, Massa_TerrenoA(img) * kH * Fz, (Xg_massa_TerrenoA(img)) - Semi_B, Yg_Massa_TerrenoA(img), M_sez)
-                Next img
-            End If
-        End If
-
-        'Sovraccarico a monte
-        If Sovra <> 0 Then
-            x_min_sovra = Xt_tot + x1_Sovra
-            x_max_sovra = Xt_tot + x2_Sovra
-            If x_min_sovra < x2_Segm(N_Segmenti) Then
-                If x_max_sovra >= x2_Segm(N_Segmenti) Then x_max_sovra = x2_Segm(N_Segmenti)
-                larg_Sovra = x_max_sovra - x_min_sovra
-                x_baric_sovra = (x_max_sovra + x_min_sovra) / 2
-                y_baric_sovra = Ht_tot + (x_baric_sovra - Xt_tot) * Math.Tan(Alpha_Strato(Numstrati) * Math.PI / 180)
-                Q_sovra = larg_Sovra * Sovra
-                If Q_sovra >= 0 Then fq = fVp Else fq = fVn
-                If NC < 4 Then Fz = fA(5) Else Fz = CSI2(3)
-                Mr = 0 : Ms = 0
-                If Q_sovra * x_baric_sovra < 0 Then
-                    For t = 1 To 4
-                        If Tipo_Sovra = Tipo_Forza(t) Then
-                            If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_Sovra
-                        End If
-                    Next t
-                    M1 = Q_sovra * fq * x_baric_sovra * Fz
-                    Tot_Mr = Tot_Mr - M1
-                    Mr = -M1
-                    Fav = "Sfav"
-                Else
-                    For t = 1 To 4
-                        If Tipo_Sovra = Tipo_Forza(t) Then
-                            If NC < 4 Then
-                                Fz = fA(2 * t - 1)
-                            Else
-                                If t = 3 Then Fz = 0 Else Fz = Csi2_Sovra
-                            End If
-                        End If
-                    Next t
-                    Ms = Q_sovra * fq * x_baric_sovra * Fz
-                    Tot_Ms = Tot_Ms + Ms
-                    Fav = "Fav "
-                End If
-                MI = Math.Abs(Q_sovra) * kH * y_baric_sovra * Fz
-                Tot_Mr = Tot_Mr + MI
-                Tot_V = Tot_V + Q_sovra * fq * Fz
-                Tot_H = Tot_H + Math.Abs(Q_sovra) * kH * Fz
-                M_sez = (Q_sovra * fq * Fz) * Semi_B - ((Ms) - (Mr + MI))
-                s = s & Scrivi_Record1(LSet("Sovraccarico monte", 27), Tipo_Sovra, Fav & " ", Q_sovra, Fz, Q_sovra * fq * Fz, Math.Abs(Q_sovra) * kH * Fz, (x_baric_sovra) - Semi_B, y_baric_sovra, M_sez)
-            End If
-        End If
-
-        'Sovraccarico a valle
-        If QValle <> 0 Then
-            If Considera_Terreno_Anteriore And Considera_Terreno_Su_Fondazione Then
-                x_min_sovra = XmaxPassiva
-                x_max_sovra = X_Intersect
-                larg_Sovra = x_max_sovra - x_min_sovra
-                ' A strip narrower than Tolleranza is left out, as in Calcola_Risultanti.
-                If larg_Sovra >= Tolleranza Then
-                    Q_sovra = larg_Sovra * QValle
-                    x_baric_sovra = (x_max_sovra + x_min_sovra) / 2
-                    y_baric_sovra = Y_Intersect + (X_Intersect - x_baric_sovra) * Math.Tan(Alpha_Strato_Ant(Numstrati_Ant) * Math.PI / 180)
-                    If Q_sovra >= 0 Then fq = fVp Else fq = fVn
-                    If NC < 4 Then Fz = fA(5) Else Fz = CSI2(3)
-                    Mr = 0 : Ms = 0
-                    If Q_sovra * x_baric_sovra < 0 Then
-                        For t = 1 To 4
-                            If Tipo_QValle = Tipo_Forza(t) Then
-                                If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_QValle
-                            End If
-                        Next t
-                        M1 = Q_sovra * fq * x_baric_sovra * Fz
-                        Tot_Mr = Tot_Mr - M1
-                        Mr = -M1
-                        Fav = "Sfav"
-                    Else
-                        For t = 1 To 4
-                            If Tipo_QValle = Tipo_Forza(t) Then
-                                If NC < 4 Then
-                                    Fz = fA(2 * t - 1)
-                                Else
-                                    If t = 3 Then Fz = 0 Else Fz = Csi2_QValle
-                                End If
-                            End If
-                        Next t
-                        Ms = Q_sovra * fq * x_baric_sovra * Fz
-                        Tot_Ms = Tot_Ms + Ms
-                        Fav = "Fav "
-                    End If
-                    MI = Math.Abs(Q_sovra) * kH * y_baric_sovra * Fz
-                    Tot_Mr = Tot_Mr + MI
-                    Tot_V = Tot_V + Q_sovra * fq * Fz
-                    Tot_H = Tot_H + Math.Abs(Q_sovra) * kH * Fz
-                    M_sez = (Q_sovra * fq * Fz) * Semi_B - ((Ms) - (Mr + MI))
-                    s = s & Scrivi_Record1(LSet("Sovraccarico valle", 27), Tipo_QValle, Fav & " ", Q_sovra, Fz, Q_sovra * fq * Fz, Math.Abs(Q_sovra) * kH * Fz, (x_baric_sovra) - Semi_B, y_baric_sovra, M_sez)
-                End If
-            End If
-        End If
-
-        'Spinta delle terre (gia' di combinazione)
-        For Indice_Segm = 1 To N_Segmenti
-            If NC < 4 Then
-                Ft_s = S_Stat_FT(NC, Indice_Segm) : Fx_s = S_Stat_FX(NC, Indice_Segm) : Fy_s = S_Stat_FY(NC, Indice_Segm)
-                Px_s = S_Stat_Px(NC, Indice_Segm) : Py_s = S_Stat_Py(NC, Indice_Segm)
-            ElseIf NC < 8 Then
-                Ft_s = S_Sism_FT(NC, Indice_Segm) : Fx_s = S_Sism_FX(NC, Indice_Segm) : Fy_s = S_Sism_FY(NC, Indice_Segm)
-                Px_s = S_Sism_Px(NC, Indice_Segm) : Py_s = S_Sism_Py(NC, Indice_Segm)
-            Else
-                Ft_s = RIB_S_Sism_FT(NC, Indice_Segm) : Fx_s = RIB_S_Sism_FX(NC, Indice_Segm) : Fy_s = RIB_S_Sism_FY(NC, Indice_Segm)
-                Px_s = RIB_S_Sism_Px(NC, Indice_Segm) : Py_s = RIB_S_Sism_Py(NC, Indice_Segm)
-            End If
-            Tot_H = Tot_H + Fx_s
-            Tot_V = Tot_V + Fy_s
-            Tot_Mr = Tot_Mr + Fx_s * Py_s
-            Tot_Mr = Tot_Mr - Fy_s * Px_s
-            M_sez = (Fy_s) * Semi_B - ((0) - (Fx_s * Py_s - Fy_s * Px_s))
-            s = s & Scrivi_Record1(LSet("Spinta terreno: Segm. n." & Format(Indice_Segm, "00"), 27), "", "     ", Ft_s, 1, Fy_s, Fx_s, (Px_s) - Semi_B, Py_s, M_sez)
-        Next Indice_Segm
-
-        'Resistenza passiva del terreno anteriore
-        If Numstrati_Ant > 0 And Spinte_ko = 1 And Considera_Resistenza_Passiva = True And Considera_Terreno_Anteriore = True Then
-            For Indice_Segm = 1 To Nro_SegmA
-                If Considera_Terreno_Su_Fondazione = False And y1_SegmA(Indice_Segm) >= YmaxPassiva - Tolleranza Then Continue For
-                If NC < 4 Then
-                    Ft_s = SV_Stat_FT(NC, Indice_Segm) : Fx_s = SV_Stat_FX(NC, Indice_Segm) : Fy_s = SV_Stat_FY(NC, Indice_Segm)
-                    Px_s = SV_Stat_Px(NC, Indice_Segm) : Py_s = SV_Stat_Py(NC, Indice_Segm)
-                ElseIf NC < 8 Then
-                    Ft_s = SV_Sism_FT(NC, Indice_Segm) : Fx_s = SV_Sism_FX(NC, Indice_Segm) : Fy_s = SV_Sism_FY(NC, Indice_Segm)
-                    Px_s = SV_Sism_Px(NC, Indice_Segm) : Py_s = SV_Sism_Py(NC, Indice_Segm)
-                Else
-                    Ft_s = RIB_SV_Sism_FT(NC, Indice_Segm) : Fx_s = RIB_SV_Sism_FX(NC, Indice_Segm) : Fy_s = RIB_SV_Sism_FY(NC, Indice_Segm)
-                    Px_s = RIB_SV_Sism_Px(NC, Indice_Segm) : Py_s = RIB_SV_Sism_Py(NC, Indice_Segm)
-                End If
-                Tot_H = Tot_H - Fx_s
-                Tot_V = Tot_V + Fy_s
-                Tot_Ms = Tot_Ms + Fx_s * Py_s
-                Tot_Ms = Tot_Ms + Fy_s * Px_s
-                M_sez = (Fy_s) * Semi_B - ((Fx_s * Py_s + Fy_s * Px_s) - (0))
-                s = s & Scrivi_Record1(LSet("Resist. passiva: Segm. n." & Format(Indice_Segm, "00"), 27), "", "     ", Ft_s, 1, Fy_s, -Fx_s, (Px_s) - Semi_B, Py_s, M_sez)
-            Next Indice_Segm
-        End If
-
-        'Spinta idrostatica a monte (gia' di combinazione)
-        If Hw > 0 Then
-            For Indice_Segm = 1 To Nro_Segmenti_SottoFalda
-                If NC < 8 Then
-                    Ft_s = SW_Tot(NC, Indice_Segm) : Fx_s = SW_FX(NC, Indice_Segm) : Fy_s = SW_FY(NC, Indice_Segm)
-                    Px_s = SW_Px(NC, Indice_Segm) : Py_s = SW_Py(NC, Indice_Segm)
-                Else
-                    Ft_s = RIB_SW_Tot(NC, Indice_Segm) : Fx_s = RIB_SW_FX(NC, Indice_Segm) : Fy_s = RIB_SW_FY(NC, Indice_Segm)
-                    Px_s = RIB_SW_Px(NC, Indice_Segm) : Py_s = RIB_SW_Py(NC, Indice_Segm)
-                End If
-                Tot_H = Tot_H + Fx_s
-                Tot_V = Tot_V + Fy_s
-                Tot_Mr = Tot_Mr + Fx_s * Py_s
-                Tot_Mr = Tot_Mr - Fy_s * Px_s
-                M_sez = (Fy_s) * Semi_B - ((0) - (Fx_s * Py_s - Fy_s * Px_s))
-                s = s & Scrivi_Record1(LSet("Spinta acqua: Segm. n." & Format(Indice_Segm, "00"), 27), "", "     ", Ft_s, 1, Fy_s, Fx_s, (Px_s) - Semi_B, Py_s, M_sez)
-            Next Indice_Segm
-        End If
-
-        'Spinta idrostatica a valle
-        If HwA > 0 Then
-            If NC < 8 Then
-                Ft_s = SWV_Tot(NC) : Fx_s = SWV_FX(NC) : Px_s = SWV_Px(NC) : Py_s = SWV_Py(NC)
-            Else
-                Ft_s = RIB_SWV_Tot(NC) : Fx_s = RIB_SWV_FX(NC) : Px_s = RIB_SWV_Px(NC) : Py_s = RIB_SWV_Py(NC)
-            End If
-            Tot_H = Tot_H - Fx_s
-            Tot_Ms = Tot_Ms + Fx_s * Py_s
-            M_sez = (0) * Semi_B - ((Fx_s * Py_s) - (0))
-            s = s & Scrivi_Record1(LSet("Spinta acqua valle", 27), "", "     ", Ft_s, 1, 0, -Fx_s, (Px_s) - Semi_B, Py_s, M_sez)
-        End If
-
-        'Sottospinta idrostatica sotto la fondazione
-        If Considera_Sottospinta = 1 Then
-            If Hw > 0 Or HwA > 0 Then
-                Dim SigV_W1_2_valle, SigV_W1_2_monte As Single
-                Dim x_valle, x_monte As Single
-                Dim Sist_W1_2, y_Sist_W1_2, my_W1_2 As Single
-
-                x_valle = X(1, 1)
-                x_monte = X(1, 2)
-                SigV_W1_2_valle = 0 : SigV_W1_2_monte = 0
-                If NC < 8 Then
-                    If HwA > 0 Then SigV_W1_2_valle = SigV_W1_Stat(NC)
-                    If Hw > 0 Then SigV_W1_2_monte = Sig_W1_Stat(NC, 1)
-                Else
-                    If HwA > 0 Then SigV_W1_2_valle = RIB_SigV_W1_Stat(NC)
-                    If Hw > 0 Then SigV_W1_2_monte = RIB_Sig_W1_Stat(NC, 1)
-                End If
-                Sist_W1_2 = 0.5 * (SigV_W1_2_valle + SigV_W1_2_monte) * (x_monte - x_valle)
-                my_W1_2 = 0.5 * SigV_W1_2_valle * (x_monte - x_valle) ^ 2
-                my_W1_2 = my_W1_2 + 0.5 * (SigV_W1_2_monte - SigV_W1_2_valle) * (x_monte - x_valle) * 2 / 3 * (x_monte - x_valle)
-                y_Sist_W1_2 = my_W1_2 / Sist_W1_2
-                Tot_V = Tot_V - Sist_W1_2
-                Tot_Mr = Tot_Mr + Sist_W1_2 * y_Sist_W1_2
-                M_sez = (-Sist_W1_2) * Semi_B - ((0) - (Sist_W1_2 * y_Sist_W1_2))
-                s = s & Scrivi_Record1(LSet("Sottospinta fondazione", 27), "", "     ", Sist_W1_2, 1, -Sist_W1_2, 0, (y_Sist_W1_2) - Semi_B, 0, M_sez)
-            End If
-        End If
-
-        'Forze orizzontali esterne
-        For img = 1 To Num_FX
-            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
-            Mr = 0 : Ms = 0 : Fav = "    "
-            If (FX(img) * y_FX(img) < 0) Or (FX(img) * y_FX(img) = 0 And FX(img) < 0) Then
-                For t = 1 To 4
-                    If Tipo_FX(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_FX(img)
-                    End If
-                Next t
-                Mr = -(FX(img) * y_FX(img) * Fz)
-                Tot_Mr = Tot_Mr - FX(img) * y_FX(img) * Fz
-                Fav = "Sfav"
-            End If
-            If (FX(img) * y_FX(img) > 0 Or FX(img) * y_FX(img) = 0 And FX(img) > 0) Then
-                For t = 1 To 4
-                    If Tipo_FX(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = Csi2_FX(img)
-                        End If
-                    End If
-                Next t
-                Ms = FX(img) * y_FX(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            Tot_H = Tot_H - FX(img) * Fz
-            M_sez = (0) * Semi_B - ((Ms) - (Mr))
-            s = s & Scrivi_Record1(LSet("Forza Fx n." & Format(img, "00"), 27), Tipo_FX(img), Fav & " ", FX(img), Fz, 0, -FX(img) * Fz, (x_FX(img)) - Semi_B, y_FX(img), M_sez)
-        Next img
-
-        'Forze verticali esterne
-        For img = 1 To Num_FY
-            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
-            Mr = 0 : Ms = 0 : Fav = "    "
-            If (FY(img) * x_FY(img) > 0 Or FY(img) * x_FY(img) = 0 And FY(img) < 0) Then
-                For t = 1 To 4
-                    If Tipo_FY(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_FY(img)
-                    End If
-                Next t
-                Mr = FY(img) * x_FY(img) * Fz
-                Tot_Mr = Tot_Mr + Mr
-                Fav = "Sfav"
-            End If
-            If (FY(img) * x_FY(img) < 0 Or FY(img) * x_FY(img) = 0 And FY(img) > 0) Then
-                For t = 1 To 4
-                    If Tipo_FY(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = Csi2_FY(img)
-                        End If
-                    End If
-                Next t
-                Ms = -(FY(img) * x_FY(img) * Fz)
-                Tot_Ms = Tot_Ms - FY(img) * x_FY(img) * Fz
-                Fav = "Fav "
-            End If
-            Tot_V = Tot_V - FY(img) * Fz
-            M_sez = (-FY(img) * Fz) * Semi_B - ((Ms) - (Mr))
-            s = s & Scrivi_Record1(LSet("Forza Fy n." & Format(img, "00"), 27), Tipo_FY(img), Fav & " ", FY(img), Fz, -FY(img) * Fz, 0, (x_FY(img)) - Semi_B, y_FY(img), M_sez)
-        Next img
-
-        'Coppie esterne
-        For img = 1 To Num_Ce
-            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
-            Mr = 0 : Ms = 0
-            If Ce(img) <= 0 Then
-                For t = 1 To 4
-                    If Tipo_Ce(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_Ce(img)
-                    End If
-                Next t
-                Mr = -(Ce(img) * Fz)
-                Tot_Mr = Tot_Mr - Ce(img) * Fz
-                Fav = "Sfav"
-            Else
-                For t = 1 To 4
-                    If Tipo_Ce(img) = Tipo_Forza(t) Then
-                        If NC < 4 Then
-                            Fz = fA(2 * t - 1)
-                        Else
-                            If t = 3 Then Fz = 0 Else Fz = Csi2_Ce(img)
-                        End If
-                    End If
-                Next t
-                Ms = Ce(img) * Fz
-                Tot_Ms = Tot_Ms + Ms
-                Fav = "Fav "
-            End If
-            M_sez = (0) * Semi_B - ((Ms) - (Mr))
-            s = s & Scrivi_Record1(LSet("Coppia Ce n." & Format(img, "00"), 27), Tipo_Ce(img), Fav & " ", Ce(img), Fz, 0, 0, (x_Ce(img)) - Semi_B, y_Ce(img), M_sez)
-        Next img
-
-        ' On the cut model the anchor pull is folded in by Calcola_MNT_Elevazione_Singola_Sezione
-        ' after Calcola_Risultanti has moved any negative overturning moment, so its row comes last.
-        If Tot_Mr < 0 Then
-            Tot_Ms = Tot_Ms - Tot_Mr
-            Tot_Mr = 0
-        End If
-        If i_tiranti = 1 Then
-            Tot_H = Tot_H - TIRO_H(NC)
-            Tot_V = Tot_V + TIRO_V(NC)
-            Tot_Ms = Tot_Ms + TIRO_H(NC) * yo_Tir + TIRO_V(NC) * xo_Tir
-            M_sez = (TIRO_V(NC)) * Semi_B - ((TIRO_H(NC) * yo_Tir + TIRO_V(NC) * xo_Tir) - (0))
-            s = s & Scrivi_Record1(LSet("Tirante di ancoraggio", 27), "", "     ", TIRO_Tirante(NC), 1, TIRO_V(NC), -TIRO_H(NC), (xo_Tir) - Semi_B, yo_Tir, M_sez)
-        End If
+        s = s & Scrivi_Righe_Azioni(NC, 1, Semi_B, Tot_V, Tot_H, Tot_Mr, Tot_Ms, Mr_Prima)
 
         ' M, N and T follow from the sums as in Calcola_MNT_Elevazione_Singola_Sezione: N and T are
         ' the vertical and horizontal resultants, M is N times its eccentricity from the centre.
@@ -1836,6 +994,454 @@ Partial Module Module4_Dettagli
         Kill(File_Sez)
 
         Scrivi_Dettaglio_Calcolo_MNT_ELEVAZIONE = s
+
+    End Function
+
+    ''' <summary>
+    ''' Writes one row for every term that Calcola_Risultanti adds for combination NC, with the same
+    ''' partial factor, sign rule and seismic scaling, and returns in Tot_V, Tot_H, Tot_Mr and Tot_Ms
+    ''' the sums, kept in the same order as Calcola_Risultanti keeps them. Mr_Prima is Tot_Mr
+    ''' before a negative overturning moment is moved to the stabilising one. With Sezione = 1
+    ''' the rows are those of the stem section of half width Semi_B (see Scrivi_Riga_Azione).
+    ''' </summary>
+    Private Function Scrivi_Righe_Azioni(ByVal NC As Integer, ByVal Sezione As Integer, ByVal Semi_B As Single, ByRef Tot_V As Single, ByRef Tot_H As Single, ByRef Tot_Mr As Single, ByRef Tot_Ms As Single, ByRef Mr_Prima As Single) As String
+
+        Dim s As String
+        Dim img, t, Indice_Segm As Integer
+        Dim fA(8) As Single
+        Dim kV, kH, fVp, fVn, fq As Single
+        Dim Fz, Mr, Ms, M1, MI As Single
+        Dim Fav As String
+        Dim Fx_s, Fy_s, Px_s, Py_s, Ft_s As Single
+        Dim x_min_sovra, x_max_sovra, larg_Sovra, x_baric_sovra, y_baric_sovra, Q_sovra As Single
+
+        ' Combinations 1 to 3 take the A1, A2 and EQU factor sets with no seismic terms. The
+        ' others take the CSI2 factors, with k_sism (RIB_k_sism for 8 and 9); 4, 6 and 8 scale
+        ' downward loads by (1 - kv), 5, 7 and 9 by (1 + kv), and upward loads the other way.
+        If NC = 1 Then
+            fA(1) = A1_1 : fA(2) = A1_2 : fA(3) = A1_3 : fA(4) = A1_4
+            fA(5) = A1_5 : fA(6) = A1_6 : fA(7) = A1_7 : fA(8) = A1_8
+        End If
+        If NC = 2 Then
+            fA(1) = A2_1 : fA(2) = A2_2 : fA(3) = A2_3 : fA(4) = A2_4
+            fA(5) = A2_5 : fA(6) = A2_6 : fA(7) = A2_7 : fA(8) = A2_8
+        End If
+        If NC = 3 Then
+            fA(1) = EQU_1 : fA(2) = EQU_2 : fA(3) = EQU_3 : fA(4) = EQU_4
+            fA(5) = EQU_5 : fA(6) = EQU_6 : fA(7) = EQU_7 : fA(8) = EQU_8
+        End If
+        kV = 0 : kH = 0
+        If NC >= 4 And NC <= 7 Then kV = k_sism_V : kH = k_sism_H
+        If NC = 8 Or NC = 9 Then kV = RIB_k_sism_V : kH = RIB_k_sism_H
+        fVp = 1 : fVn = 1
+        If NC = 4 Or NC = 6 Or NC = 8 Then fVp = 1 - kV : fVn = 1 + kV
+        If NC = 5 Or NC = 7 Or NC = 9 Then fVp = 1 + kV : fVn = 1 - kV
+
+        Tot_V = 0 : Tot_H = 0 : Tot_Mr = 0 : Tot_Ms = 0
+
+        s = ""
+
+        'Pesi propri del muro
+        For img = 1 To Nummat
+            If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
+            Mr = 0 : Ms = 0
+            If Peso_mat(img) * Xg_mat(img) < 0 Then
+                For t = 1 To 4
+                    If Tipo_Mat(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then Fz = fA(2 * t) Else Fz = CSI2(t)
+                    End If
+                Next t
+                M1 = Peso_mat(img) * fVp * Xg_mat(img) * Fz
+                Tot_Mr = Tot_Mr - M1
+                Mr = -M1
+                Fav = "Sfav"
+            Else
+                For t = 1 To 4
+                    If Tipo_Mat(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then
+                            Fz = fA(2 * t - 1)
+                        Else
+                            If t = 3 Then Fz = 0 Else Fz = CSI2(t)
+                        End If
+                    End If
+                Next t
+                Ms = Peso_mat(img) * fVp * Xg_mat(img) * Fz
+                Tot_Ms = Tot_Ms + Ms
+                Fav = "Fav "
+            End If
+            ' Horizontal inertia of the weight; zero in combinations 1 to 3.
+            MI = Peso_mat(img) * kH * Yg_mat(img) * Fz
+            Tot_Mr = Tot_Mr + MI
+            Tot_V = Tot_V + Peso_mat(img) * fVp * Fz
+            Tot_H = Tot_H + Peso_mat(img) * kH * Fz
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Muro: Mat. n." & Format(img, "00"), 27), Tipo_Mat(img), Fav, Peso_mat(img), Fz, Peso_mat(img) * fVp * Fz, Peso_mat(img) * kH * Fz, Xg_mat(img), Yg_mat(img), Mr + MI, Ms)
+        Next img
+
+        'Terreno sulla fondazione (primo tipo di azione)
+        For img = 1 To Num_Aree_Terreno
+            If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
+            Mr = 0 : Ms = 0
+            If Massa_Terreno(img) * Xg_massa_Terreno(img) < 0 Then
+                If NC < 4 Then Fz = fA(2)
+                M1 = Massa_Terreno(img) * fVp * Xg_massa_Terreno(img) * Fz
+                Tot_Mr = Tot_Mr - M1
+                Mr = -M1
+                Fav = "Sfav"
+            Else
+                If NC < 4 Then Fz = fA(1)
+                Ms = Massa_Terreno(img) * fVp * Xg_massa_Terreno(img) * Fz
+                Tot_Ms = Tot_Ms + Ms
+                Fav = "Fav "
+            End If
+            MI = Massa_Terreno(img) * kH * Yg_Massa_Terreno(img) * Fz
+            Tot_Mr = Tot_Mr + MI
+            Tot_V = Tot_V + Massa_Terreno(img) * fVp * Fz
+            Tot_H = Tot_H + Massa_Terreno(img) * kH * Fz
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Terreno monte: Area n." & Format(img, "00"), 27), Tipo_Forza(1), Fav, Massa_Terreno(img), Fz, Massa_Terreno(img) * fVp * Fz, Massa_Terreno(img) * kH * Fz, Xg_massa_Terreno(img), Yg_Massa_Terreno(img), Mr + MI, Ms)
+        Next img
+
+        'Terreno anteriore sulla fondazione
+        If Numstrati_Ant > 0 Then
+            If (Considera_Terreno_Anteriore And Considera_Terreno_Su_Fondazione) And Num_Aree_TerrenoA > 0 Then
+                For img = 1 To Num_Aree_TerrenoA
+                    If NC < 4 Then Fz = fA(1) Else Fz = CSI2(1)
+                    Mr = 0 : Ms = 0
+                    If Massa_TerrenoA(img) * Xg_massa_TerrenoA(img) < 0 Then
+                        If NC < 4 Then Fz = fA(2)
+                        M1 = Massa_TerrenoA(img) * fVp * Xg_massa_TerrenoA(img) * Fz
+                        Tot_Mr = Tot_Mr - M1
+                        Mr = -M1
+                        Fav = "Sfav"
+                    Else
+                        If NC < 4 Then Fz = fA(1)
+                        Ms = Massa_TerrenoA(img) * fVp * Xg_massa_TerrenoA(img) * Fz
+                        Tot_Ms = Tot_Ms + Ms
+                        Fav = "Fav "
+                    End If
+                    MI = Massa_TerrenoA(img) * kH * Yg_Massa_TerrenoA(img) * Fz
+                    Tot_Mr = Tot_Mr + MI
+                    Tot_V = Tot_V + Massa_TerrenoA(img) * fVp * Fz
+                    Tot_H = Tot_H + Massa_TerrenoA(img) * kH * Fz
+                    s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Terreno valle: Area n." & Format(img, "00"), 27), Tipo_Forza(1), Fav, Massa_TerrenoA(img), Fz, Massa_TerrenoA(img) * fVp * Fz, Massa_TerrenoA(img) * kH * Fz, Xg_massa_TerrenoA(img), Yg_Massa_TerrenoA(img), Mr + MI, Ms)
+                Next img
+            End If
+        End If
+
+        'Sovraccarico a monte
+        If Sovra <> 0 Then
+            x_min_sovra = Xt_tot + x1_Sovra
+            x_max_sovra = Xt_tot + x2_Sovra
+            If x_min_sovra < x2_Segm(N_Segmenti) Then
+                If x_max_sovra >= x2_Segm(N_Segmenti) Then x_max_sovra = x2_Segm(N_Segmenti)
+                larg_Sovra = x_max_sovra - x_min_sovra
+                x_baric_sovra = (x_max_sovra + x_min_sovra) / 2
+                y_baric_sovra = Ht_tot + (x_baric_sovra - Xt_tot) * Math.Tan(Alpha_Strato(Numstrati) * Math.PI / 180)
+                Q_sovra = larg_Sovra * Sovra
+                If Q_sovra >= 0 Then fq = fVp Else fq = fVn
+                If NC < 4 Then Fz = fA(5) Else Fz = CSI2(3)
+                Mr = 0 : Ms = 0
+                If Q_sovra * x_baric_sovra < 0 Then
+                    For t = 1 To 4
+                        If Tipo_Sovra = Tipo_Forza(t) Then
+                            If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_Sovra
+                        End If
+                    Next t
+                    M1 = Q_sovra * fq * x_baric_sovra * Fz
+                    Tot_Mr = Tot_Mr - M1
+                    Mr = -M1
+                    Fav = "Sfav"
+                Else
+                    For t = 1 To 4
+                        If Tipo_Sovra = Tipo_Forza(t) Then
+                            If NC < 4 Then
+                                Fz = fA(2 * t - 1)
+                            Else
+                                If t = 3 Then Fz = 0 Else Fz = Csi2_Sovra
+                            End If
+                        End If
+                    Next t
+                    Ms = Q_sovra * fq * x_baric_sovra * Fz
+                    Tot_Ms = Tot_Ms + Ms
+                    Fav = "Fav "
+                End If
+                MI = Math.Abs(Q_sovra) * kH * y_baric_sovra * Fz
+                Tot_Mr = Tot_Mr + MI
+                Tot_V = Tot_V + Q_sovra * fq * Fz
+                Tot_H = Tot_H + Math.Abs(Q_sovra) * kH * Fz
+                s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Sovraccarico monte", 27), Tipo_Sovra, Fav, Q_sovra, Fz, Q_sovra * fq * Fz, Math.Abs(Q_sovra) * kH * Fz, x_baric_sovra, y_baric_sovra, Mr + MI, Ms)
+            End If
+        End If
+
+        'Sovraccarico a valle
+        If QValle <> 0 Then
+            If Considera_Terreno_Anteriore And Considera_Terreno_Su_Fondazione Then
+                x_min_sovra = XmaxPassiva
+                x_max_sovra = X_Intersect
+                larg_Sovra = x_max_sovra - x_min_sovra
+                ' A strip narrower than Tolleranza is left out, as in Calcola_Risultanti.
+                If larg_Sovra >= Tolleranza Then
+                    Q_sovra = larg_Sovra * QValle
+                    x_baric_sovra = (x_max_sovra + x_min_sovra) / 2
+                    y_baric_sovra = Y_Intersect + (X_Intersect - x_baric_sovra) * Math.Tan(Alpha_Strato_Ant(Numstrati_Ant) * Math.PI / 180)
+                    If Q_sovra >= 0 Then fq = fVp Else fq = fVn
+                    If NC < 4 Then Fz = fA(5) Else Fz = CSI2(3)
+                    Mr = 0 : Ms = 0
+                    If Q_sovra * x_baric_sovra < 0 Then
+                        For t = 1 To 4
+                            If Tipo_QValle = Tipo_Forza(t) Then
+                                If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_QValle
+                            End If
+                        Next t
+                        M1 = Q_sovra * fq * x_baric_sovra * Fz
+                        Tot_Mr = Tot_Mr - M1
+                        Mr = -M1
+                        Fav = "Sfav"
+                    Else
+                        For t = 1 To 4
+                            If Tipo_QValle = Tipo_Forza(t) Then
+                                If NC < 4 Then
+                                    Fz = fA(2 * t - 1)
+                                Else
+                                    If t = 3 Then Fz = 0 Else Fz = Csi2_QValle
+                                End If
+                            End If
+                        Next t
+                        Ms = Q_sovra * fq * x_baric_sovra * Fz
+                        Tot_Ms = Tot_Ms + Ms
+                        Fav = "Fav "
+                    End If
+                    MI = Math.Abs(Q_sovra) * kH * y_baric_sovra * Fz
+                    Tot_Mr = Tot_Mr + MI
+                    Tot_V = Tot_V + Q_sovra * fq * Fz
+                    Tot_H = Tot_H + Math.Abs(Q_sovra) * kH * Fz
+                    s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Sovraccarico valle", 27), Tipo_QValle, Fav, Q_sovra, Fz, Q_sovra * fq * Fz, Math.Abs(Q_sovra) * kH * Fz, x_baric_sovra, y_baric_sovra, Mr + MI, Ms)
+                End If
+            End If
+        End If
+
+        'Spinta delle terre (gia' di combinazione)
+        For Indice_Segm = 1 To N_Segmenti
+            If NC < 4 Then
+                Ft_s = S_Stat_FT(NC, Indice_Segm) : Fx_s = S_Stat_FX(NC, Indice_Segm) : Fy_s = S_Stat_FY(NC, Indice_Segm)
+                Px_s = S_Stat_Px(NC, Indice_Segm) : Py_s = S_Stat_Py(NC, Indice_Segm)
+            ElseIf NC < 8 Then
+                Ft_s = S_Sism_FT(NC, Indice_Segm) : Fx_s = S_Sism_FX(NC, Indice_Segm) : Fy_s = S_Sism_FY(NC, Indice_Segm)
+                Px_s = S_Sism_Px(NC, Indice_Segm) : Py_s = S_Sism_Py(NC, Indice_Segm)
+            Else
+                Ft_s = RIB_S_Sism_FT(NC, Indice_Segm) : Fx_s = RIB_S_Sism_FX(NC, Indice_Segm) : Fy_s = RIB_S_Sism_FY(NC, Indice_Segm)
+                Px_s = RIB_S_Sism_Px(NC, Indice_Segm) : Py_s = RIB_S_Sism_Py(NC, Indice_Segm)
+            End If
+            Tot_H = Tot_H + Fx_s
+            Tot_V = Tot_V + Fy_s
+            Tot_Mr = Tot_Mr + Fx_s * Py_s
+            Tot_Mr = Tot_Mr - Fy_s * Px_s
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Spinta terreno: Segm. n." & Format(Indice_Segm, "00"), 27), "", "    ", Ft_s, 1, Fy_s, Fx_s, Px_s, Py_s, Fx_s * Py_s - Fy_s * Px_s, 0)
+        Next Indice_Segm
+
+        'Resistenza passiva del terreno anteriore
+        If Numstrati_Ant > 0 And Spinte_ko = 1 And Considera_Resistenza_Passiva = True And Considera_Terreno_Anteriore = True Then
+            For Indice_Segm = 1 To Nro_SegmA
+                If Considera_Terreno_Su_Fondazione = False And y1_SegmA(Indice_Segm) >= YmaxPassiva - Tolleranza Then Continue For
+                If NC < 4 Then
+                    Ft_s = SV_Stat_FT(NC, Indice_Segm) : Fx_s = SV_Stat_FX(NC, Indice_Segm) : Fy_s = SV_Stat_FY(NC, Indice_Segm)
+                    Px_s = SV_Stat_Px(NC, Indice_Segm) : Py_s = SV_Stat_Py(NC, Indice_Segm)
+                ElseIf NC < 8 Then
+                    Ft_s = SV_Sism_FT(NC, Indice_Segm) : Fx_s = SV_Sism_FX(NC, Indice_Segm) : Fy_s = SV_Sism_FY(NC, Indice_Segm)
+                    Px_s = SV_Sism_Px(NC, Indice_Segm) : Py_s = SV_Sism_Py(NC, Indice_Segm)
+                Else
+                    Ft_s = RIB_SV_Sism_FT(NC, Indice_Segm) : Fx_s = RIB_SV_Sism_FX(NC, Indice_Segm) : Fy_s = RIB_SV_Sism_FY(NC, Indice_Segm)
+                    Px_s = RIB_SV_Sism_Px(NC, Indice_Segm) : Py_s = RIB_SV_Sism_Py(NC, Indice_Segm)
+                End If
+                Tot_H = Tot_H - Fx_s
+                Tot_V = Tot_V + Fy_s
+                Tot_Ms = Tot_Ms + Fx_s * Py_s
+                Tot_Ms = Tot_Ms + Fy_s * Px_s
+                s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Resist. passiva: Segm. n." & Format(Indice_Segm, "00"), 27), "", "    ", Ft_s, 1, Fy_s, -Fx_s, Px_s, Py_s, 0, Fx_s * Py_s + Fy_s * Px_s)
+            Next Indice_Segm
+        End If
+
+        'Spinta idrostatica a monte (gia' di combinazione)
+        If Hw > 0 Then
+            For Indice_Segm = 1 To Nro_Segmenti_SottoFalda
+                If NC < 8 Then
+                    Ft_s = SW_Tot(NC, Indice_Segm) : Fx_s = SW_FX(NC, Indice_Segm) : Fy_s = SW_FY(NC, Indice_Segm)
+                    Px_s = SW_Px(NC, Indice_Segm) : Py_s = SW_Py(NC, Indice_Segm)
+                Else
+                    Ft_s = RIB_SW_Tot(NC, Indice_Segm) : Fx_s = RIB_SW_FX(NC, Indice_Segm) : Fy_s = RIB_SW_FY(NC, Indice_Segm)
+                    Px_s = RIB_SW_Px(NC, Indice_Segm) : Py_s = RIB_SW_Py(NC, Indice_Segm)
+                End If
+                Tot_H = Tot_H + Fx_s
+                Tot_V = Tot_V + Fy_s
+                Tot_Mr = Tot_Mr + Fx_s * Py_s
+                Tot_Mr = Tot_Mr - Fy_s * Px_s
+                s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Spinta acqua: Segm. n." & Format(Indice_Segm, "00"), 27), "", "    ", Ft_s, 1, Fy_s, Fx_s, Px_s, Py_s, Fx_s * Py_s - Fy_s * Px_s, 0)
+            Next Indice_Segm
+        End If
+
+        'Spinta idrostatica a valle
+        If HwA > 0 Then
+            If NC < 8 Then
+                Ft_s = SWV_Tot(NC) : Fx_s = SWV_FX(NC) : Px_s = SWV_Px(NC) : Py_s = SWV_Py(NC)
+            Else
+                Ft_s = RIB_SWV_Tot(NC) : Fx_s = RIB_SWV_FX(NC) : Px_s = RIB_SWV_Px(NC) : Py_s = RIB_SWV_Py(NC)
+            End If
+            Tot_H = Tot_H - Fx_s
+            Tot_Ms = Tot_Ms + Fx_s * Py_s
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Spinta acqua valle", 27), "", "    ", Ft_s, 1, 0, -Fx_s, Px_s, Py_s, 0, Fx_s * Py_s)
+        End If
+
+        'Sottospinta idrostatica sotto la fondazione
+        If Considera_Sottospinta = 1 Then
+            If Hw > 0 Or HwA > 0 Then
+                Dim SigV_W1_2_valle, SigV_W1_2_monte As Single
+                Dim x_valle, x_monte As Single
+                Dim Sist_W1_2, y_Sist_W1_2, my_W1_2 As Single
+
+                x_valle = X(1, 1)
+                x_monte = X(1, 2)
+                SigV_W1_2_valle = 0 : SigV_W1_2_monte = 0
+                If NC < 8 Then
+                    If HwA > 0 Then SigV_W1_2_valle = SigV_W1_Stat(NC)
+                    If Hw > 0 Then SigV_W1_2_monte = Sig_W1_Stat(NC, 1)
+                Else
+                    If HwA > 0 Then SigV_W1_2_valle = RIB_SigV_W1_Stat(NC)
+                    If Hw > 0 Then SigV_W1_2_monte = RIB_Sig_W1_Stat(NC, 1)
+                End If
+                Sist_W1_2 = 0.5 * (SigV_W1_2_valle + SigV_W1_2_monte) * (x_monte - x_valle)
+                my_W1_2 = 0.5 * SigV_W1_2_valle * (x_monte - x_valle) ^ 2
+                my_W1_2 = my_W1_2 + 0.5 * (SigV_W1_2_monte - SigV_W1_2_valle) * (x_monte - x_valle) * 2 / 3 * (x_monte - x_valle)
+                y_Sist_W1_2 = my_W1_2 / Sist_W1_2
+                Tot_V = Tot_V - Sist_W1_2
+                Tot_Mr = Tot_Mr + Sist_W1_2 * y_Sist_W1_2
+                s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Sottospinta fondazione", 27), "", "    ", Sist_W1_2, 1, -Sist_W1_2, 0, y_Sist_W1_2, 0, Sist_W1_2 * y_Sist_W1_2, 0)
+            End If
+        End If
+
+        'Forze orizzontali esterne
+        For img = 1 To Num_FX
+            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
+            Mr = 0 : Ms = 0 : Fav = "    "
+            If (FX(img) * y_FX(img) < 0) Or (FX(img) * y_FX(img) = 0 And FX(img) < 0) Then
+                For t = 1 To 4
+                    If Tipo_FX(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_FX(img)
+                    End If
+                Next t
+                Mr = -(FX(img) * y_FX(img) * Fz)
+                Tot_Mr = Tot_Mr - FX(img) * y_FX(img) * Fz
+                Fav = "Sfav"
+            End If
+            If (FX(img) * y_FX(img) > 0 Or FX(img) * y_FX(img) = 0 And FX(img) > 0) Then
+                For t = 1 To 4
+                    If Tipo_FX(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then
+                            Fz = fA(2 * t - 1)
+                        Else
+                            If t = 3 Then Fz = 0 Else Fz = Csi2_FX(img)
+                        End If
+                    End If
+                Next t
+                Ms = FX(img) * y_FX(img) * Fz
+                Tot_Ms = Tot_Ms + Ms
+                Fav = "Fav "
+            End If
+            Tot_H = Tot_H - FX(img) * Fz
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Forza Fx n." & Format(img, "00"), 27), Tipo_FX(img), Fav, FX(img), Fz, 0, -FX(img) * Fz, x_FX(img), y_FX(img), Mr, Ms)
+        Next img
+
+        'Forze verticali esterne
+        For img = 1 To Num_FY
+            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
+            Mr = 0 : Ms = 0 : Fav = "    "
+            If (FY(img) * x_FY(img) > 0 Or FY(img) * x_FY(img) = 0 And FY(img) < 0) Then
+                For t = 1 To 4
+                    If Tipo_FY(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_FY(img)
+                    End If
+                Next t
+                Mr = FY(img) * x_FY(img) * Fz
+                Tot_Mr = Tot_Mr + Mr
+                Fav = "Sfav"
+            End If
+            If (FY(img) * x_FY(img) < 0 Or FY(img) * x_FY(img) = 0 And FY(img) > 0) Then
+                For t = 1 To 4
+                    If Tipo_FY(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then
+                            Fz = fA(2 * t - 1)
+                        Else
+                            If t = 3 Then Fz = 0 Else Fz = Csi2_FY(img)
+                        End If
+                    End If
+                Next t
+                Ms = -(FY(img) * x_FY(img) * Fz)
+                Tot_Ms = Tot_Ms - FY(img) * x_FY(img) * Fz
+                Fav = "Fav "
+            End If
+            Tot_V = Tot_V - FY(img) * Fz
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Forza Fy n." & Format(img, "00"), 27), Tipo_FY(img), Fav, FY(img), Fz, -FY(img) * Fz, 0, x_FY(img), y_FY(img), Mr, Ms)
+        Next img
+
+        'Coppie esterne
+        For img = 1 To Num_Ce
+            If NC < 4 Then Fz = fA(6) Else Fz = CSI2(3)
+            Mr = 0 : Ms = 0
+            If Ce(img) <= 0 Then
+                For t = 1 To 4
+                    If Tipo_Ce(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then Fz = fA(2 * t) Else Fz = Csi2_Ce(img)
+                    End If
+                Next t
+                Mr = -(Ce(img) * Fz)
+                Tot_Mr = Tot_Mr - Ce(img) * Fz
+                Fav = "Sfav"
+            Else
+                For t = 1 To 4
+                    If Tipo_Ce(img) = Tipo_Forza(t) Then
+                        If NC < 4 Then
+                            Fz = fA(2 * t - 1)
+                        Else
+                            If t = 3 Then Fz = 0 Else Fz = Csi2_Ce(img)
+                        End If
+                    End If
+                Next t
+                Ms = Ce(img) * Fz
+                Tot_Ms = Tot_Ms + Ms
+                Fav = "Fav "
+            End If
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Coppia Ce n." & Format(img, "00"), 27), Tipo_Ce(img), Fav, Ce(img), Fz, 0, 0, x_Ce(img), y_Ce(img), Mr, Ms)
+        Next img
+
+        ' The anchor pull is folded into the resultants by Calcola_Verifiche (on the cut stem model by
+        ' Calcola_MNT_Elevazione_Singola_Sezione) after Calcola_Risultanti has moved any negative
+        ' overturning moment, so its row comes last.
+        Mr_Prima = Tot_Mr
+        If Tot_Mr < 0 Then
+            Tot_Ms = Tot_Ms - Tot_Mr
+            Tot_Mr = 0
+        End If
+        If i_tiranti = 1 Then
+            Tot_H = Tot_H - TIRO_H(NC)
+            Tot_V = Tot_V + TIRO_V(NC)
+            Tot_Ms = Tot_Ms + TIRO_H(NC) * yo_Tir + TIRO_V(NC) * xo_Tir
+            s = s & Scrivi_Riga_Azione(Sezione, Semi_B, LSet("Tirante di ancoraggio", 27), "", "    ", TIRO_Tirante(NC), 1, TIRO_V(NC), -TIRO_H(NC), xo_Tir, yo_Tir, 0, TIRO_H(NC) * yo_Tir + TIRO_V(NC) * xo_Tir)
+        End If
+
+        Scrivi_Righe_Azioni = s
+
+    End Function
+
+    ''' <summary>
+    ''' One row of Scrivi_Righe_Azioni, given as Scrivi_Record takes it. With Sezione = 1 it is the
+    ''' Scrivi_Record1 row of the stem section instead: x from the centre of the section of half
+    ''' width Semi_B and the moment M = Fv*h/2 - (Mstab - Mrib) about that centre.
+    ''' </summary>
+    Private Function Scrivi_Riga_Azione(ByVal Sezione As Integer, ByVal Semi_B As Single, ByVal Decrizione As String, ByVal Tipo_Az As String, ByVal Fav As String, ByVal ForzaTot As Single, ByVal coeff As Single, ByVal ForzaV As Single, ByVal ForzaH As Single, ByVal x_coord As Single, ByVal y_coord As Single, ByVal M_rib As Single, ByVal M_stab As Single) As String
+
+        If Sezione = 1 Then
+            Scrivi_Riga_Azione = Scrivi_Record1(Decrizione, Tipo_Az, Fav & " ", ForzaTot, coeff, ForzaV, ForzaH, x_coord - Semi_B, y_coord, ForzaV * Semi_B - (M_stab - M_rib))
+        Else
+            Scrivi_Riga_Azione = Scrivi_Record(Decrizione, Tipo_Az, Fav, ForzaTot, coeff, ForzaV, ForzaH, x_coord, y_coord, M_rib, M_stab)
+        End If
 
     End Function
 
