@@ -1,51 +1,10 @@
 Imports System.Drawing
-Imports System.IO
 
 ''' <summary>
 ''' The section drawing in the main window (PictureBox1.Paint) and the layer end points it and
 ''' Calcola_Limiti compute, which the wall and global-stability calculations read.
 ''' </summary>
 Public Class DisegnoTests
-
-    ''' <summary>A cantilever wall 3 m wide and 4.6 m high, back face 10% battered, two back
-    ''' layers (2.5 m flat, 2 m at 10°), one front layer 0.8 m on the toe, water at 2 m and 0.5 m,
-    ''' a surcharge, one force of each kind. As File › Salva writes it.</summary>
-    Private Shared ReadOnly Progetto As String() = {
-        "MB_Muro Rev 3.04", "", "", "", "", " 3             0             2 ", " 1             1 ", "1   1",
-        "   3.00   0.60   0.80   1.40", "   4.00   0.0000   0.40   0.1000", "   0.00   0.00",
-        "   0.00   0.00   0.00   0.00   0.00", "   25.00   0.00", "   1.000   1.000   1.000",
-        "      0.90   1.00    1.00", "      1.10   1.30    1.00", "      0.80   0.80    0.80", "      1.50   1.50    1.30",
-        "      0.00   0.00    0.00", "      1.50   1.50    1.30", "      0.00   0.00    0.00", "      1.00   1.00    1.00",
-        "      1.00   1.25    ", "      1.00   1.25    ", "      1.00   1.40    ", "      1.00   1.00    ",
-        "      1.00   1.00    1.40", "      1.00   1.00    1.10", "      1.00   1.00    1.15",
-        " 1 ", " 8 ", "     0.00     0.00", "     3.00     0.00", "     3.00     0.60", "     1.60     0.60",
-        "     1.20     4.60", "     0.80     4.60", "     0.80     0.60", "     0.00     0.60", "     25.00     1",
-        " 2 ", "     2.50     18.00     0.00     30.00     0.00", "     2.00     19.00     5.00     28.00     10.00",
-        "     19.00     10.00     32.00", "     2.00     10.00", "     0.00     999.00     10.00     0.30     3",
-        " 1 ", "     1.20     4.60     20.00     1.00     1", " 1 ", "     1.00     4.60     -30.00     1.00     1",
-        " 1 ", "     2.50     3.50     15.00     1.00     1",
-        "     0.0000", "     1.00", "     1.00", "     A", "     0.0000", "     0.0000", " 0 ", " 0 ",
-        "     0.38", "     0.20", "     0.0000", "     0.0000", "     1.10", "    15    15", "    0.20",
-        "    0.00    6.90", "    0.00    0.00", "    3.00    0.00", "    0.50", "5.00     1.00     1", "0.50",
-        "0.00", "0.00", "True", "True", " 1 ", "     0.80     18.00     0.00     30.00     0.00",
-        "      1.00   1.00    1.40", "False", "0.500", "NTC18", "      1.20   1.00    1.00    1.20", "50", ""}
-
-    ''' <summary>Opens the project as File › Apri does once a file is chosen.</summary>
-    Private Shared Sub Apri(f As Form1)
-        Dim nome = Path.Combine(Cartella, "disegno.inp")
-        File.WriteAllText(nome, String.Join(vbCrLf, Progetto))
-        Svuota_Tutto()
-        NomeFileInput = nome
-        Leggi_Dati_Input(nome)
-        f.Form1_Activated(f, EventArgs.Empty)
-        Calcola_XMinimo_Muro()
-        Calcola_XMassimo_Muro()
-        Calcola_YMinimo_Muro()
-        Calcola_YMassimo_Muro()
-        Calcola_Limiti()
-        Ottimizza(f.PictureBox1.Width, f.PictureBox1.Height)
-        DisegnaOK = 1
-    End Sub
 
     Private Shared Function Disegna(f As Form1) As Bitmap
         Dim bmp As New Bitmap(f.PictureBox1.Width, f.PictureBox1.Height)
@@ -69,7 +28,7 @@ Public Class DisegnoTests
         Dim f = Principale()
         Esegui(Sub()
                    Estremo_SX_Strato(2) = New PointF(0, 0) : Xt_tot = 0 : X2_Sup_Ant = 0
-                   Apri(f)
+                   Apri(f, "disegno.inp")
                    ' Without any paint, Calcola_Limiti has set them: the back face runs from
                    ' (1.6, 0.6) to (1.2, 4.6), the stem's front face is x = 0.8.
                    Assert.Equal(1.41F, Estremo_SX_Strato(1).X, 3)
@@ -95,7 +54,7 @@ Public Class DisegnoTests
     Public Sub Stabilita_globale_dalla_finestra_da_fattori_positivi_e_il_cerchio_critico()
         Dim f = Principale()
         Esegui(Sub()
-                   Apri(f)
+                   Apri(f, "disegno.inp")
                    Disegna(f)
                    f.Menu_GStab.PerformClick()
                    Assert.True(Modalita_Gstab)

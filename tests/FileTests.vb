@@ -27,13 +27,13 @@ Public Class FileTests
     End Sub
 
     ''' <summary>
-    ''' Writes the wall of ReportsTests to a new file and opens it with File > Apri, from the state
+    ''' Writes the sample wall to a new file and opens it with File > Apri, from the state
     ''' an empty project leaves, so Apri does not ask about unsaved data.
     ''' </summary>
     Private Shared Function Apri(nome As String) As Form1
         Dim f = Principale()
         Dim p = Path.Combine(Cartella, nome)
-        File.WriteAllLines(p, DirectCast(GetType(ReportsTests).GetField("Progetto", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing), String()))
+        File.WriteAllLines(p, Progetto)
         Esegui(Sub()
                    If Modalita_Gstab Then f.Menu_GStab.PerformClick()
                    Svuota_Tutto()
@@ -41,7 +41,8 @@ Public Class FileTests
                    Scegli(f.OpenFileDialog1, p)
                    f.MenuApri.PerformClick()
                End Sub)
-        Return f
+        ' Back at the main window once the dialog has gone, as the user is for the next menu.
+        Return Principale()
     End Function
 
     <Fact>
@@ -150,8 +151,7 @@ Public Class FileTests
 
     <Fact>
     Public Sub Output_su_file_riporta_le_verifiche_della_modalita()
-        Dim m = GetType(ReportsTests).GetMethod("Apri_E_Calcola", BindingFlags.NonPublic Or BindingFlags.Static)
-        Dim f = DirectCast(m.Invoke(Nothing, Nothing), Form1)
+        Dim f = Apri_E_Calcola()
         Dim muro = Path.Combine(Cartella, "muro.txt")
         Dim gstab = Path.Combine(Cartella, "gstab.txt")
         Esegui(Sub()
@@ -164,6 +164,7 @@ Public Class FileTests
                    Assert.Equal(f.CAP_1.Text, Regex.Match(testo, "Nrd/Ned +([0-9.]+)").Groups(1).Value)
 
                    f.Menu_GStab.PerformClick()
+                   f.RB_Bishop.PerformClick()
                    f.MenuSolve.PerformClick()
                    Scegli(f.SaveFileDialog2, gstab)
                    f.MenuStampaRISULTATI.PerformClick()

@@ -1,17 +1,10 @@
 Imports System.IO
-Imports System.Reflection
 
 ''' <summary>
 ''' The calculation options dialog (Form7), the text windows of details and results (Form10,
 ''' Form_Output) and the About window, opened from the menus and buttons as the user opens them.
 ''' </summary>
 Public Class FinestreTests
-
-    ''' <summary>The wall of ReportsTests, opened and solved as its tests do.</summary>
-    Private Shared Function Apri_E_Calcola() As Form1
-        Dim m = GetType(ReportsTests).GetMethod("Apri_E_Calcola", BindingFlags.NonPublic Or BindingFlags.Static)
-        Return DirectCast(m.Invoke(Nothing, Nothing), Form1)
-    End Function
 
     Private Shared Sub Chiudi(Of T As Form)()
         For Each d In Aperte(Of T)()

@@ -9,46 +9,6 @@ Imports System.Linq
 ''' </summary>
 Public Class GeometriaTests
 
-    ''' <summary>A cantilever wall 3 m wide and 4.6 m high with two back layers, water, a surcharge
-    ''' and one force of each kind, as File › Salva writes it.</summary>
-    Private Shared ReadOnly Progetto As String() = {
-        "MB_Muro Rev 3.04", "", "", "", "", " 3             0             2 ", " 1             1 ", "1   1",
-        "   3.00   0.60   0.80   1.40", "   4.00   0.0000   0.40   0.1000", "   0.00   0.00",
-        "   0.00   0.00   0.00   0.00   0.00", "   25.00   0.00", "   1.000   1.000   1.000",
-        "      0.90   1.00    1.00", "      1.10   1.30    1.00", "      0.80   0.80    0.80", "      1.50   1.50    1.30",
-        "      0.00   0.00    0.00", "      1.50   1.50    1.30", "      0.00   0.00    0.00", "      1.00   1.00    1.00",
-        "      1.00   1.25    ", "      1.00   1.25    ", "      1.00   1.40    ", "      1.00   1.00    ",
-        "      1.00   1.00    1.40", "      1.00   1.00    1.10", "      1.00   1.00    1.15",
-        " 1 ", " 8 ", "     0.00     0.00", "     3.00     0.00", "     3.00     0.60", "     1.60     0.60",
-        "     1.20     4.60", "     0.80     4.60", "     0.80     0.60", "     0.00     0.60", "     25.00     1",
-        " 2 ", "     2.50     18.00     0.00     30.00     0.00", "     2.00     19.00     5.00     28.00     10.00",
-        "     19.00     10.00     32.00", "     2.00     10.00", "     0.00     999.00     10.00     0.30     3",
-        " 1 ", "     1.20     4.60     20.00     1.00     1", " 1 ", "     1.00     4.60     -30.00     1.00     1",
-        " 1 ", "     2.50     3.50     15.00     1.00     1",
-        "     0.0000", "     1.00", "     1.00", "     A", "     0.0000", "     0.0000", " 0 ", " 0 ",
-        "     0.38", "     0.20", "     0.0000", "     0.0000", "     1.10", "    15    15", "    0.20",
-        "    0.00    6.90", "    0.00    0.00", "    3.00    0.00", "    0.50", "5.00     1.00     1", "0.50",
-        "0.00", "0.00", "True", "True", " 1 ", "     0.80     18.00     0.00     30.00     0.00",
-        "      1.00   1.00    1.40", "False", "0.500", "NTC18", "      1.20   1.00    1.00    1.20", "50", ""}
-
-    ''' <summary>Opens the project as File › Apri does once a file is chosen.</summary>
-    Private Shared Sub Apri(f As Form1)
-        Dim nome = Path.Combine(Cartella, "geometria.inp")
-        File.WriteAllText(nome, String.Join(vbCrLf, Progetto))
-        If Modalita_Gstab Then f.Menu_GStab.PerformClick()
-        Svuota_Tutto()
-        NomeFileInput = nome
-        Leggi_Dati_Input(nome)
-        Calcola_XMinimo_Muro()
-        Calcola_XMassimo_Muro()
-        Calcola_YMinimo_Muro()
-        Calcola_YMassimo_Muro()
-        Calcola_Limiti()
-        Input_Geometria = True
-        Calcolato = 0
-        f.Form1_Activated(f, EventArgs.Empty)
-    End Sub
-
     ''' <summary>Raises a control's DoubleClick as the user's double-click does.</summary>
     Private Shared Sub Doppio_Clic(c As Control)
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
@@ -71,7 +31,7 @@ Public Class GeometriaTests
         Dim f = Principale()
         Dim nome = Path.Combine(Cartella, "titoli.inp")
         Esegui(Sub()
-                   Apri(f)
+                   Apri(f, "geometria.inp")
                    f.MnuTitoli.PerformClick()
                    Application.DoEvents()
                    Dim d = Application.OpenForms.OfType(Of FormTitoli)().Last()
@@ -157,7 +117,7 @@ Public Class GeometriaTests
     Public Sub Edita_Coordinate_sposta_un_punto_e_aggiunge_un_materiale()
         Dim f = Principale()
         Esegui(Sub()
-                   Apri(f)
+                   Apri(f, "geometria.inp")
                    Calcolato = 1
                    ' Past the warning answered Yes, the menu opens the editor.
                    Dim d As New Form2
@@ -206,7 +166,7 @@ Public Class GeometriaTests
     Public Sub Elimina_punto_e_subito_Ok_toglie_quel_punto()
         Dim f = Principale()
         Esegui(Sub()
-                   Apri(f)
+                   Apri(f, "geometria.inp")
                    Dim d As New Form2
                    d.Show()
                    Application.DoEvents()
@@ -229,7 +189,7 @@ Public Class GeometriaTests
     Public Sub Bordi_fondazione_spostano_il_muro_e_ricalcolano()
         Dim f = Principale()
         Esegui(Sub()
-                   Apri(f)
+                   Apri(f, "geometria.inp")
                    f.MenuSolve.PerformClick()
                    Assert.Equal(1, Calcolato)
                    Dim V = RISULTANTE_V(1)

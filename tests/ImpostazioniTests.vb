@@ -88,6 +88,8 @@ Public Class ImpostazioniTests
     Public Sub Pali_e_Tiranti_elencano_tipologie_e_coefficienti()
         Dim f = Principale()
         Esegui(Sub()
+                   ' The sample has no anchors: the dialog starts from the permanent type.
+                   Apri(f, "impostazioni.inp")
                    f.MnuPali.PerformClick()
                    Application.DoEvents()
                    Dim d = Application.OpenForms.OfType(Of Form5)().Last()

@@ -1,5 +1,4 @@
 Imports System.Drawing
-Imports System.IO
 Imports System.Reflection
 
 ''' <summary>
@@ -8,120 +7,18 @@ Imports System.Reflection
 ''' </summary>
 Public Class MntTests
 
-    ''' <summary>A wall with heel and toe, two soil layers, surcharge, water, an Fx, an Fy and a couple.</summary>
-    Private Shared ReadOnly Progetto As String() = {
-        "MB_Muro Rev 3.04",
-        "",
-        "",
-        "",
-        "",
-        " 3             0             2 ",
-        " 1             1 ",
-        "1   1",
-        "   3.00   0.60   0.80   1.40",
-        "   4.00   0.0000   0.40   0.1000",
-        "   0.00   0.00",
-        "   0.00   0.00   0.00   0.00   0.00",
-        "   25.00   0.00",
-        "   1.000   1.000   1.000",
-        "      0.90   1.00    1.00",
-        "      1.10   1.30    1.00",
-        "      0.80   0.80    0.80",
-        "      1.50   1.50    1.30",
-        "      0.00   0.00    0.00",
-        "      1.50   1.50    1.30",
-        "      0.00   0.00    0.00",
-        "      1.00   1.00    1.00",
-        "      1.00   1.25    ",
-        "      1.00   1.25    ",
-        "      1.00   1.40    ",
-        "      1.00   1.00    ",
-        "      1.00   1.00    1.40",
-        "      1.00   1.00    1.10",
-        "      1.00   1.00    1.15",
-        " 1 ",
-        " 8 ",
-        "     0.00     0.00",
-        "     3.00     0.00",
-        "     3.00     0.60",
-        "     1.60     0.60",
-        "     1.20     4.60",
-        "     0.80     4.60",
-        "     0.80     0.60",
-        "     0.00     0.60",
-        "     25.00     1",
-        " 2 ",
-        "     2.50     18.00     0.00     30.00     0.00",
-        "     2.00     19.00     5.00     28.00     10.00",
-        "     19.00     10.00     32.00",
-        "     2.00     10.00",
-        "     0.00     999.00     10.00     0.30     3",
-        " 1 ",
-        "     1.20     4.60     20.00     1.00     1",
-        " 1 ",
-        "     1.00     4.60     -30.00     1.00     1",
-        " 1 ",
-        "     2.50     3.50     15.00     1.00     1",
-        "     0.0000",
-        "     1.00",
-        "     1.00",
-        "     A",
-        "     0.0000",
-        "     0.0000",
-        " 0 ",
-        " 0 ",
-        "     0.38",
-        "     0.20",
-        "     0.0000",
-        "     0.0000",
-        "     1.10",
-        "    15    15",
-        "    0.20",
-        "    0.00    6.90",
-        "    0.00    0.00",
-        "    3.00    0.00",
-        "    0.50",
-        "5.00     1.00     1",
-        "0.50",
-        "0.00",
-        "0.00",
-        "True",
-        "True",
-        " 1 ",
-        "     0.80     18.00     0.00     30.00     0.00",
-        "      1.00   1.00    1.40",
-        "False",
-        "0.500",
-        "NTC18",
-        "      1.20   1.00    1.00    1.20",
-        "50"
-    }
-
     ''' <summary>
-    ''' Writes the project and opens it as File > Apri does once a file is chosen, solves it through
-    ''' the Calcola menu, then ticks MNT with the moment radio chosen and the first combination.
+    ''' Opens the sample wall as File > Apri does and solves it through the Calcola menu, then
+    ''' ticks MNT with the moment radio chosen and the first combination.
     ''' </summary>
     Private Shared Function Apri_Calcola_MNT() As Form1
         Dim f = Principale()
-        Dim p = Path.Combine(Cartella, "mnt.inp")
-        File.WriteAllLines(p, Progetto)
         Esegui(Sub()
-                   If Modalita_Gstab Then f.Menu_GStab.PerformClick()
                    f.CB_MNT.Checked = False
                    f.CB_Invil.Checked = False
-                   Svuota_Tutto()
-                   NomeFileInput = p
-                   Leggi_Dati_Input(NomeFileInput)
-                   Calcola_XMinimo_Muro()
-                   Calcola_XMassimo_Muro()
-                   Calcola_YMinimo_Muro()
-                   Calcola_YMassimo_Muro()
-                   Calcola_Limiti()
-                   Ottimizza(f.PictureBox1.Width, f.PictureBox1.Height)
-                   Input_Geometria = True
-                   Calcolato = 0
-                   MNT_Elevazione_Calcolati = False
-                   f.MenuSolve.PerformClick()
+               End Sub)
+        Apri_E_Calcola()
+        Esegui(Sub()
                    ' The user's Yes to the no-seismic-action prompt, so later solves ask nothing.
                    Calcola_Comunque_No_Sisma = True
                    f.Comb1.Checked = True

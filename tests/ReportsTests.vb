@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.IO
 Imports System.Linq
 Imports System.Text.RegularExpressions
 
@@ -9,97 +8,8 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class ReportsTests
 
-    ''' <summary>A wall with two soil layers, surcharge, water and an Fx, an Fy and a couple.</summary>
-    Private Shared ReadOnly Progetto As String() = {
-        "MB_Muro Rev 3.04",
-        "",
-        "",
-        "",
-        "",
-        " 3             0             2 ",
-        " 1             1 ",
-        "1   1",
-        "   3.00   0.60   0.80   1.40",
-        "   4.00   0.0000   0.40   0.1000",
-        "   0.00   0.00",
-        "   0.00   0.00   0.00   0.00   0.00",
-        "   25.00   0.00",
-        "   1.000   1.000   1.000",
-        "      0.90   1.00    1.00",
-        "      1.10   1.30    1.00",
-        "      0.80   0.80    0.80",
-        "      1.50   1.50    1.30",
-        "      0.00   0.00    0.00",
-        "      1.50   1.50    1.30",
-        "      0.00   0.00    0.00",
-        "      1.00   1.00    1.00",
-        "      1.00   1.25    ",
-        "      1.00   1.25    ",
-        "      1.00   1.40    ",
-        "      1.00   1.00    ",
-        "      1.00   1.00    1.40",
-        "      1.00   1.00    1.10",
-        "      1.00   1.00    1.15",
-        " 1 ",
-        " 8 ",
-        "     0.00     0.00",
-        "     3.00     0.00",
-        "     3.00     0.60",
-        "     1.60     0.60",
-        "     1.20     4.60",
-        "     0.80     4.60",
-        "     0.80     0.60",
-        "     0.00     0.60",
-        "     25.00     1",
-        " 2 ",
-        "     2.50     18.00     0.00     30.00     0.00",
-        "     2.00     19.00     5.00     28.00     10.00",
-        "     19.00     10.00     32.00",
-        "     2.00     10.00",
-        "     0.00     999.00     10.00     0.30     3",
-        " 1 ",
-        "     1.20     4.60     20.00     1.00     1",
-        " 1 ",
-        "     1.00     4.60     -30.00     1.00     1",
-        " 1 ",
-        "     2.50     3.50     15.00     1.00     1",
-        "     0.0000",
-        "     1.00",
-        "     1.00",
-        "     A",
-        "     0.0000",
-        "     0.0000",
-        " 0 ",
-        " 0 ",
-        "     0.38",
-        "     0.20",
-        "     0.0000",
-        "     0.0000",
-        "     1.10",
-        "    15    15",
-        "    0.20",
-        "    0.00    6.90",
-        "    0.00    0.00",
-        "    3.00    0.00",
-        "    0.50",
-        "5.00     1.00     1",
-        "0.50",
-        "0.00",
-        "0.00",
-        "True",
-        "True",
-        " 1 ",
-        "     0.80     18.00     0.00     30.00     0.00",
-        "      1.00   1.00    1.40",
-        "False",
-        "0.500",
-        "NTC18",
-        "      1.20   1.00    1.00    1.20",
-        "50"
-    }
-
     ''' <summary>
-    ''' The same wall with seismic coefficients and an anchor, and at-rest thrust as anchors need,
+    ''' The sample wall with seismic coefficients and an anchor, and at-rest thrust as anchors need,
     ''' written as Salva_Dati writes it.
     ''' </summary>
     Private Shared Function Progetto_Sisma_Tirante() As String()
@@ -116,36 +26,6 @@ Public Class ReportsTests
         Return r.ToArray()
     End Function
 
-    ''' <summary>
-    ''' Writes the project and opens it as File > Apri does once a file is chosen, then solves it
-    ''' through the Calcola menu.
-    ''' </summary>
-    Private Shared Function Apri_E_Calcola() As Form1
-        Return Apri_Progetto_E_Calcola(Progetto)
-    End Function
-
-    Private Shared Function Apri_Progetto_E_Calcola(righe As String()) As Form1
-        Dim f = Principale()
-        Dim p = Path.Combine(Cartella, "reports.inp")
-        File.WriteAllLines(p, righe)
-        Esegui(Sub()
-                   If Modalita_Gstab Then f.Menu_GStab.PerformClick()
-                   Svuota_Tutto()
-                   NomeFileInput = p
-                   Leggi_Dati_Input(NomeFileInput)
-                   Calcola_XMinimo_Muro()
-                   Calcola_XMassimo_Muro()
-                   Calcola_YMinimo_Muro()
-                   Calcola_YMassimo_Muro()
-                   Calcola_Limiti()
-                   Input_Geometria = True
-                   Calcolato = 0
-                   MNT_Elevazione_Calcolati = False
-                   f.MenuSolve.PerformClick()
-               End Sub)
-        Return f
-    End Function
-
     ''' <summary>The number after "label =" in the text, as written with two decimals.</summary>
     Private Shared Function Valore(testo As String, etichetta As String) As Double
         Dim m = Regex.Match(testo, Regex.Escape(etichetta) & "\s*=\s*(-?[0-9]+\.[0-9]+)")
@@ -155,7 +35,7 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub Dettagli_risultanti_hanno_le_somme_del_calcolo()
-        Dim f = Apri_Progetto_E_Calcola(Progetto_Sisma_Tirante())
+        Dim f = Apri_E_Calcola(Progetto_Sisma_Tirante())
         Esegui(Sub()
                    Assert.Equal(1, Calcolato)
                    f.Comb1.Checked = True
@@ -188,7 +68,7 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub Dettaglio_Janbu_ha_le_forze_e_il_fattore_del_calcolo()
-        Dim f = Apri_Progetto_E_Calcola(Progetto_Sisma_Tirante())
+        Dim f = Apri_E_Calcola(Progetto_Sisma_Tirante())
         Esegui(Sub()
                    f.Menu_GStab.PerformClick()
                    f.RB_Janbu.PerformClick()
@@ -217,7 +97,7 @@ Public Class ReportsTests
 
     <Fact>
     Public Sub Dettaglio_sezione_elevazione_ha_M_N_T_della_sezione()
-        Apri_Progetto_E_Calcola(Progetto_Sisma_Tirante())
+        Apri_E_Calcola(Progetto_Sisma_Tirante())
         Esegui(Sub()
                    Calcola_MNT = 1
                    Calcola_MNT_Elevazione()
