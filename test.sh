@@ -7,7 +7,7 @@ export MONO_IOMAP=all
 if [ -z "$DISPLAY" ]; then
     export DISPLAY=:${QUAROLIA_DISPLAY:-91}
     Xvfb "$DISPLAY" -screen 0 1600x1200x24 >/dev/null 2>&1 &
-    sleep 1
+    for i in $(seq 50); do [ -e "/tmp/.X11-unix/X${DISPLAY#:}" ] && break; sleep 0.1; done
     openbox >/dev/null 2>&1 &
     sleep 1
 fi

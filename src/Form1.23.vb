@@ -98,7 +98,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
         g.TranslateTransform(20, 20)
 
         g.DrawRectangle(myPen, 0, 0, 180, 265)
-        Scheda_Testo(g, "MB Muro " & Versione_Programma, 8, FontStyle.Regular, Brushes.Black, 0, -4)
+        Scheda_Testo(g, "QuaroLia " & Versione_Programma, 8, FontStyle.Regular, Brushes.Black, 0, -4)
         Scheda_Testo(g, "Pag. " & Format(Pagina_Anteprima, "0"), 8, FontStyle.Regular, Brushes.Black, 168, -4)
         Scheda_Testo(g, Titolo1, 12, FontStyle.Bold, Brushes.Black, 3, 3)
         Scheda_Testo(g, Titolo2, 12, FontStyle.Regular, Brushes.Black, 3, 8)
