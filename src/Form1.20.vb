@@ -145,6 +145,7 @@ Partial Public Class Form1
             SCIV_9.Visible = Righe_8_9
             RIB_9.Visible = Righe_8_9
             CAP_9.Visible = Righe_8_9
+            If Not Righe_8_9 And (Comb8.Checked Or Comb9.Checked) Then Comb1.Checked = True
         End If
 
         Comb1.Text = Comb_Description(1)
@@ -196,6 +197,7 @@ Partial Public Class Form1
         Primo_Calcolo = 0
         Calcolato_Gstab = False
         Primo_Calcolo_Gstab = False
+        CB_MNT.Checked = False
         Comb1.Checked = True
         If Not Modalita_Gstab Then
             Call Riempie_Campi_Verifiche()

@@ -90,6 +90,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub BT_CA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BT_CA.Click
+        ' A project or the options may have changed Units since the tables were filled.
+        If Units <> Units_Materiali_CA Then Imposta_Materiali_CA()
         Dim F_CA As New Form_CA
         F_CA.Show()
     End Sub

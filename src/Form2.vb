@@ -62,10 +62,12 @@ Public Class Form2
     End Sub
 
 
+    Dim Caricamento_Coord As Boolean
     Sub Carica_Coord()
 
         Dim I As Integer
         Dim NR As DataRow
+        Caricamento_Coord = True
         For I = 1 To Numnp(N_materiale)
             NR = DT1.NewRow
             Dim S_X, S_Y As String
@@ -80,6 +82,7 @@ Public Class Form2
             NR.Item("Y") = S_Y
             DT1.Rows.Add(NR)
         Next
+        Caricamento_Coord = False
         Label4.Text = "N. Punti = " + Str(Numnp(N_materiale))
         TB_Gamma.Text = Format(Gamma_Mat(N_materiale), "###0.00")
         Mid(TB_Gamma.Text, Len(TB_Gamma.Text) - 2, 1) = "."
@@ -289,7 +292,7 @@ Public Class Form2
         ' The grid also moves its current cell by itself while DT1 is being refilled (DT1.Clear,
         ' then Carica_Coord adds the rows one by one); until all the points are back, the rows
         ' read below are missing, so that move is skipped.
-        If DT1.Rows.Count < Numnp(N_materiale) Then Exit Sub
+        If Caricamento_Coord Or DT1.Rows.Count = 0 Then Exit Sub
 
         ' For material 1, points 1 and 2 form the foundation line, so point 1 is forced to (0,0)
         ' and point 2 to y=0 on every cell move.

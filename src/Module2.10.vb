@@ -2,8 +2,8 @@ Partial Module Module2
 
     ''' <summary>
     ''' Sets Dati_cambiati to True when the data in memory differ from the open project file
-    ''' NomeFileInput or, with no project open, from the snapshot FILE_TEMP1 that startup, New and
-    ''' Svuota_Tutto save. The data are written with Salva_Dati to the scratch file FILE_TEMP and
+    ''' NomeFileInput or, with no project open, from the snapshot FILE_TEMP1 that startup and New
+    ''' save. The data are written with Salva_Dati to the scratch file FILE_TEMP and
     ''' compared line by line with that file; the first line, which holds only the program
     ''' version, is not compared. The scratch file is deleted afterwards.
     ''' </summary>

@@ -72,6 +72,7 @@ Partial Module Module2
             yo = Origine_Maglia.Y + (Nro_Centri_Y - 1) * Passo
             If xo > xmax Then xmax = xo
             If yo > ymax Then ymax = yo
+            Calcola_Estremi_Strati()
             CALCOLA_SUPERFICI_SCIVOLAMENTO()
         End If
 

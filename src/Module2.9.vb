@@ -254,6 +254,9 @@ Partial Module Module2
 
     End Sub
 
+    ''' <summary>The Units that the strengths of Imposta_Materiali_CA were written in.</summary>
+    Public Units_Materiali_CA As Integer
+
     ''' <summary>
     ''' Fills Form_CA's concrete and steel tables and starting values: NTC concrete classes with Rck
     ''' and fck, B450C plus "Altro" (entry 2, whose values the user types), covers in cm, gamma_c
@@ -265,6 +268,7 @@ Partial Module Module2
 
         Dim k As Single
 
+        Units_Materiali_CA = Units
         k = 1
         If Units = 1 Or Units = 2 Then k = 10
 
