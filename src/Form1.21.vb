@@ -265,16 +265,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 End If
 
                 '-->DIAGRAMMI DELLA COMBINAZIONE SCELTA, DOPO IL CALCOLO DEL MURO
-                NC = 0
-                If Comb1.Checked Then NC = 1
-                If Comb2.Checked Then NC = 2
-                If Comb3.Checked Then NC = 3
-                If Comb4.Checked Then NC = 4
-                If Comb5.Checked Then NC = 5
-                If Comb6.Checked Then NC = 6
-                If Comb7.Checked Then NC = 7
-                If Comb8.Checked Then NC = 8
-                If Comb9.Checked Then NC = 9
+                NC = Combinazione_Scelta()
                 If Calcolato = 1 And Modalita_Gstab = False And NC > 0 And NC <= N_Comb Then
                     ' While a re-solve waits on its prompt (MNT, C.A.), the arrays may still be
                     ' sized for another cut of the wall: the diagrams wait for the next paint.
@@ -344,6 +335,19 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
         Dim testo As String = prefisso & Format(Abs(q), "0.00").Replace(",", ".") & " " & unita
         g.DrawString(testo, fnt, Brushes.Brown, (px(x1) + px(x2) - g.MeasureString(testo, fnt).Width) / 2, (py(y1) + py(y2)) / 2 - h - 18)
     End Sub
+
+    ''' <summary>
+    ''' The combination chosen with Comb1 to Comb9; the last checked button wins, as in the results
+    ''' grid, and 0 when none is checked.
+    ''' </summary>
+    Friend Function Combinazione_Scelta() As Integer
+        Dim Radio() As RadioButton = {Comb1, Comb2, Comb3, Comb4, Comb5, Comb6, Comb7, Comb8, Comb9}
+        Dim i As Integer
+        Combinazione_Scelta = 0
+        For i = 1 To 9
+            If Radio(i - 1).Checked Then Combinazione_Scelta = i
+        Next
+    End Function
 
     ''' <summary>
     ''' Diagrams of combination NC after a wall solve, each behind its check box: thrust arrows per
@@ -506,14 +510,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
         Next i
         If Calcolato_Gstab = False Then Exit Sub
 
-        Dim Comb_Scelta As Integer = 0
-        If Comb1.Checked Then Comb_Scelta = 1
-        If Comb2.Checked Then Comb_Scelta = 2
-        If Comb3.Checked Then Comb_Scelta = 3
-        If Comb4.Checked Then Comb_Scelta = 4
-        If Comb5.Checked Then Comb_Scelta = 5
-        If Comb6.Checked Then Comb_Scelta = 6
-        If Comb7.Checked Then Comb_Scelta = 7
+        Dim Comb_Scelta As Integer = Combinazione_Scelta()
         Dim i_visu As Integer, j_visu As Integer, Fs As Single, metodo As String = "", colore As Color = Color.Black
         If RB_Fellenius.Checked Then
             i_visu = i_c_min_fellenius(Comb_Scelta) : j_visu = j_c_min_fellenius(Comb_Scelta) : Fs = FsMin_Fellenius(Comb_Scelta) : metodo = "Fellenius" : colore = Color.Red

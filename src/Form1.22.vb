@@ -117,16 +117,7 @@ Partial Public Class Form1
         If Calcola_MNT = 0 Then Exit Sub
         If Not MNT_Elevazione_Calcolati Then Exit Sub
 
-        n_comb = 0
-        If Comb1.Checked Then n_comb = 1
-        If Comb2.Checked Then n_comb = 2
-        If Comb3.Checked Then n_comb = 3
-        If Comb4.Checked Then n_comb = 4
-        If Comb5.Checked Then n_comb = 5
-        If Comb6.Checked Then n_comb = 6
-        If Comb7.Checked Then n_comb = 7
-        If Comb8.Checked Then n_comb = 8
-        If Comb9.Checked Then n_comb = 9
+        n_comb = Combinazione_Scelta()
 
         If Chk_Norm.Checked Then
             V_Elev = N_Sez : V_Post = NRM_Sez_Post : V_Ant = NRM_Sez_Ant

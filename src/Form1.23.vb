@@ -42,18 +42,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
 
         Pagina_Anteprima = Pagina_Anteprima + 1
 
-        ' The last checked combination button wins, as in the results grid. If none is checked,
-        ' element 0 of the result arrays is read.
-        Dim Comb_Scelta As Integer
-        If Comb1.Checked = True Then Comb_Scelta = 1
-        If Comb2.Checked = True Then Comb_Scelta = 2
-        If Comb3.Checked = True Then Comb_Scelta = 3
-        If Comb4.Checked = True Then Comb_Scelta = 4
-        If Comb5.Checked = True Then Comb_Scelta = 5
-        If Comb6.Checked = True Then Comb_Scelta = 6
-        If Comb7.Checked = True Then Comb_Scelta = 7
-        If Comb8.Checked = True Then Comb_Scelta = 8
-        If Comb9.Checked = True Then Comb_Scelta = 9
+        Dim Comb_Scelta As Integer = Combinazione_Scelta()
 
         If Calcolato = 0 Then
             testo_prn = "DATI DEL MURO (calcolo non eseguito)"
