@@ -186,7 +186,7 @@ Public Class CalcoloTests
             radice = Path.GetDirectoryName(radice.TrimEnd(Path.DirectorySeparatorChar))
         Loop
         Dim f = Principale()
-        File.Copy(Path.Combine(radice, "src", "Manuale_Uso.pdf"), Path.Combine(Cartella, "C:/MB_Software/MB_Muro_3.0/Manuale_Uso.pdf"), True)
+        File.Copy(Path.Combine(radice, "src", "Manuale_Uso.pdf"), Path.Combine(Installazione(), "Manuale_Uso.pdf"), True)
         Dim apri = Path.Combine(Cartella, "apri")
         Directory.CreateDirectory(apri)
         Dim nota = Path.Combine(apri, "aperto.txt")
@@ -202,7 +202,7 @@ Public Class CalcoloTests
                 Threading.Thread.Sleep(100)
             Loop
             Dim aperto = File.ReadAllText(nota).Trim()
-            Assert.Equal(Path.Combine(Cartella, "C:/MB_Software/MB_Muro_3.0/Manuale_Uso.pdf"), aperto)
+            Assert.Equal(Path.Combine(Installazione(), "Manuale_Uso.pdf"), aperto)
             Assert.True(File.Exists(aperto))
         Finally
             Environment.SetEnvironmentVariable("PATH", percorso)

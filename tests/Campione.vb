@@ -1,8 +1,9 @@
 Imports System.IO
+Imports System.Reflection
 
 ''' <summary>
-''' The sample wall the tests open, and the steps File > Apri takes once a file is chosen, so
-''' that every test starts from the same project.
+''' The sample wall the tests open, and opening it through File > Apri with the dialog answered,
+''' so that every test starts from the same project in the state the program leaves it.
 ''' </summary>
 Public Module Campione
 
@@ -31,9 +32,27 @@ Public Module Campione
         "      1.00   1.00    1.40", "False", "0.500", "NTC18", "      1.20   1.00    1.00    1.20", "50"}
 
     ''' <summary>
+    ''' Types the name into the file dialog that the next click opens and presses its Open/Save
+    ''' button, as the user does.
+    ''' </summary>
+    Public Sub Scegli(dialogo As FileDialog, nome As String)
+        dialogo.FileName = nome
+        Dim bottone = DirectCast(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), Button)
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               If bottone.Visible Then
+                                   t.Stop()
+                                   bottone.PerformClick()
+                               End If
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>
     ''' Writes the lines (the sample when none are given) to a file of that name in the working
-    ''' folder and opens it in wall mode as File > Apri does once the file is chosen. Runs on the
-    ''' window's thread, inside Esegui.
+    ''' folder and opens it in wall mode with File > Apri, from the state an empty project leaves
+    ''' so Apri does not ask about unsaved data. Runs on the window's thread, inside Esegui, and
+    ''' ends with the main window active again, as the user is for the next menu.
     ''' </summary>
     Public Sub Apri(f As Form1, nome As String, Optional righe As String() = Nothing)
         Dim p = Path.Combine(Cartella, nome)
@@ -41,19 +60,10 @@ Public Module Campione
         If Modalita_Gstab Or Input_Gstab Then f.Menu_GStab.PerformClick()
         If Modalita_Gstab Or Input_Gstab Then f.Menu_GStab.PerformClick()
         Svuota_Tutto()
-        NomeFileInput = p
-        Leggi_Dati_Input(NomeFileInput)
-        f.Form1_Activated(f, EventArgs.Empty)
-        Calcola_XMinimo_Muro()
-        Calcola_XMassimo_Muro()
-        Calcola_YMinimo_Muro()
-        Calcola_YMassimo_Muro()
-        Calcola_Limiti()
-        Ottimizza(f.PictureBox1.Width, f.PictureBox1.Height)
-        DisegnaOK = 1
-        Input_Geometria = True
-        Calcolato = 0
-        MNT_Elevazione_Calcolati = False
+        Messaggi.Clear()
+        Scegli(f.OpenFileDialog1, p)
+        f.MenuApri.PerformClick()
+        Principale()
     End Sub
 
     ''' <summary>

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 Imports System.Text.RegularExpressions
 
 ''' <summary>
@@ -9,46 +8,11 @@ Imports System.Text.RegularExpressions
 ''' </summary>
 Public Class FileTests
 
-    ''' <summary>
-    ''' Types the name into the file dialog that the next click opens and presses its Open/Save
-    ''' button, as the user does.
-    ''' </summary>
-    Private Shared Sub Scegli(dialogo As FileDialog, nome As String)
-        dialogo.FileName = nome
-        Dim bottone = DirectCast(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialogo), Button)
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               If bottone.Visible Then
-                                   t.Stop()
-                                   bottone.PerformClick()
-                               End If
-                           End Sub
-        t.Start()
-    End Sub
-
-    ''' <summary>
-    ''' Writes the sample wall to a new file and opens it with File > Apri, from the state
-    ''' an empty project leaves, so Apri does not ask about unsaved data.
-    ''' </summary>
-    Private Shared Function Apri(nome As String) As Form1
-        Dim f = Principale()
-        Dim p = Path.Combine(Cartella, nome)
-        File.WriteAllLines(p, Progetto)
-        Esegui(Sub()
-                   If Modalita_Gstab Then f.Menu_GStab.PerformClick()
-                   Svuota_Tutto()
-                   Messaggi.Clear()
-                   Scegli(f.OpenFileDialog1, p)
-                   f.MenuApri.PerformClick()
-               End Sub)
-        ' Back at the main window once the dialog has gone, as the user is for the next menu.
-        Return Principale()
-    End Function
-
     <Fact>
     Public Sub Nuovo_chiede_se_i_dati_sono_cambiati_poi_svuota_il_progetto()
-        Dim f = Apri("nuovo.inp")
+        Dim f = Principale()
         Esegui(Sub()
+                   Apri(f, "nuovo.inp")
                    Sovra = Sovra + 5
                    f.MenuNuovo.PerformClick()
                    ' The box is closed with its default button, Cancel: the data stay.
@@ -70,8 +34,9 @@ Public Class FileTests
 
     <Fact>
     Public Sub Apri_legge_il_progetto_scelto_pronto_da_calcolare()
-        Dim f = Apri("apri.inp")
+        Dim f = Principale()
         Esegui(Sub()
+                   Apri(f, "apri.inp")
                    Assert.Empty(Messaggi)
                    Assert.Equal(Path.Combine(Cartella, "apri.inp"), NomeFileInput)
                    Assert.EndsWith(NomeFileInput, f.Text)
@@ -93,9 +58,10 @@ Public Class FileTests
 
     <Fact>
     Public Sub Salva_e_Salva_con_Nome_scrivono_cio_che_Apri_rilegge()
-        Dim f = Apri("salva.inp")
+        Dim f = Principale()
         Dim p2 = Path.Combine(Cartella, "salva-copia.inp")
         Esegui(Sub()
+                   Apri(f, "salva.inp")
                    Sovra = 12.5
                    i_micro = 1
                    xv_Micro = 0.4 : iv_Micro = 1.2 : xm_Micro = 2.6 : im_Micro = 1.5
@@ -132,9 +98,10 @@ Public Class FileTests
 
     <Fact>
     Public Sub Stampa_Dati_a_video_e_su_file_riportano_il_progetto()
-        Dim f = Apri("dati.inp")
+        Dim f = Principale()
         Dim testo = Path.Combine(Cartella, "dati.txt")
         Esegui(Sub()
+                   Apri(f, "dati.inp")
                    f.MenuVediDati.PerformClick()
                    Dim finestra = Aperte(Of Form_Dati)().Single()
                    Dim video = finestra.TextBox1.Text
@@ -177,8 +144,9 @@ Public Class FileTests
 
     <Fact>
     Public Sub Exit_chiede_se_i_dati_sono_cambiati_e_Annulla_resta()
-        Dim f = Apri("exit.inp")
+        Dim f = Principale()
         Esegui(Sub()
+                   Apri(f, "exit.inp")
                    Sovra = Sovra + 5
                    f.MenuExit.PerformClick()
                    ' The box is closed with its default button, Cancel: the program goes on.

@@ -99,7 +99,7 @@ Public Class FinestreTests
             radice = Path.GetDirectoryName(radice.TrimEnd(Path.DirectorySeparatorChar))
         Loop
         Dim f = Principale()
-        File.Copy(Path.Combine(radice, "src", "INFO.txt"), Path.Combine(Cartella, "C:/MB_Software/MB_Muro_3.0/INFO.txt"), True)
+        File.Copy(Path.Combine(radice, "src", "INFO.txt"), Path.Combine(Installazione(), "INFO.txt"), True)
         Esegui(Sub()
                    f.MnuInfo.PerformClick()
                    Dim a = Aperte(Of FormAbout)().Single()

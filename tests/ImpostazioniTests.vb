@@ -7,15 +7,11 @@ Imports System.Linq
 ''' </summary>
 Public Class ImpostazioniTests
 
-    Private Shared Function Installazione() As String
-        Return Path.Combine(Cartella, "C:/MB_Software/MB_Muro_3.0")
-    End Function
-
     <Fact>
     Public Sub Avvio_scrive_e_rilegge_i_quattro_file()
         Principale()
-        For Each nome In {"MB_Muro.ini", "MB_Muro_SIS.ini", "MB_Muro_PT.ini", "MB_Muro_CB.ini"}
-            Assert.True(File.Exists(Path.Combine(Installazione(), nome)), nome)
+        For Each nome In {File_ini, File_SIS_ini, File_PT_ini, File_CB_ini}
+            Assert.True(File.Exists(Percorso(nome)), nome)
         Next
         Esegui(Sub()
                    Assert.Equal(1.3F, NTC18_A1_2)
@@ -64,7 +60,7 @@ Public Class ImpostazioniTests
     <Fact>
     Public Sub File_modificato_dall_utente_letto_e_non_sovrascritto()
         Principale()
-        Dim nome = Path.Combine(Installazione(), "MB_Muro.ini")
+        Dim nome = Percorso(File_ini)
         Dim originale = File.ReadAllText(nome)
         Try
             Dim righe = File.ReadAllLines(nome)

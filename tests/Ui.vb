@@ -16,7 +16,7 @@ Public Module Ui
     Private ReadOnly guard As New Object
     Private finestra As Form1
 
-    ''' <summary>The working folder; the install folder is C:/MB_Software/MB_Muro_3.0 below it.</summary>
+    ''' <summary>The working folder; the install folder the program's Windows paths name lies below it.</summary>
     Public Cartella As String
 
     ''' <summary>
@@ -70,6 +70,19 @@ Public Module Ui
         Avvia()
         marshal.Invoke(a)
     End Sub
+
+    ''' <summary>
+    ''' Where one of the program's Windows paths (the globals Form1_Load sets) lies below the
+    ''' working folder, as MONO_IOMAP=all maps it.
+    ''' </summary>
+    Public Function Percorso(windows As String) As String
+        Return Path.Combine(Cartella, windows.Replace("\", "/"))
+    End Function
+
+    ''' <summary>The install folder, once the main window is loaded.</summary>
+    Public Function Installazione() As String
+        Return Percorso(Directory_Installazione)
+    End Function
 
     ''' <summary>The open windows of type T, oldest first.</summary>
     Public Function Aperte(Of T As Form)() As List(Of T)
