@@ -143,14 +143,24 @@ Public Class MntTests
     End Sub
 
     <Fact>
-    Public Sub CA_apre_Form_CA()
+    Public Sub CA_apre_Form_CA_con_armature_e_resistenze_nelle_unita_del_progetto()
         Dim f = Apri_Calcola_MNT()
         Esegui(Sub()
-                   Dim prima = Aperte(Of Form_CA)().Count
                    f.BT_CA.PerformClick()
-                   Dim finestre = Aperte(Of Form_CA)()
-                   Assert.Equal(prima + 1, finestre.Count)
-                   finestre(finestre.Count - 1).Close()
+                   Dim ca = Aperte(Of Form_CA)().Last()
+                   Assert.Contains("391.30 MPa", ca.LBL_fyd_acciaio.Text)
+                   Assert.True(As_PRG_Elev_Post(0) > 0 And Not Single.IsInfinity(As_PRG_Elev_Post(0)))
+                   ca.Close()
+               End Sub)
+        ' The same wall saved in t: the strengths are in kg/cm2, as Form_CA's labels say.
+        Dim righe = Progetto.ToArray()
+        righe(5) = " 1             0             2 "
+        Apri_E_Calcola(righe)
+        Esegui(Sub()
+                   f.BT_CA.PerformClick()
+                   Dim ca = Aperte(Of Form_CA)().Last()
+                   Assert.Contains("3913.04 kg/cm2", ca.LBL_fyd_acciaio.Text)
+                   ca.Close()
                    f.CB_MNT.Checked = False
                End Sub)
     End Sub
