@@ -35,13 +35,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
         Dim py = Function(yv As Single) CSng(oy - yv * scY)
         Dim Punto = Function(s As String) s.Replace(",", ".")
 
-        Dim u_forza As String = "", u_momento As String = "", u_press As String = ""
-        Select Case Units
-            Case 1 : u_forza = "t" : u_momento = "tm" : u_press = "t/m2"
-            Case 2 : u_forza = "kg" : u_momento = "kgm" : u_press = "kg/m2"
-            Case 3 : u_forza = "kN" : u_momento = "kNm" : u_press = "kPa"
-            Case 4 : u_forza = "MN" : u_momento = "MNm" : u_press = "MPa"
-        End Select
+        Dim u_forza As String = Scheda_Unita("F"), u_momento As String = Scheda_Unita("M"), u_press As String = Scheda_Unita("P")
 
         g.SmoothingMode = SmoothingMode.AntiAlias
         Using myPen As New Pen(Color.Black, 1), fnt As New Font("Arial", 8), fntB As New Font("Arial", 9, FontStyle.Bold)
