@@ -2468,7 +2468,7 @@ Partial Class Form1
         Me.Label49.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label49.Location = New System.Drawing.Point(8, 26)
         Me.Label49.Name = "Label49"
-        Me.Label49.Size = New System.Drawing.Size(96, 16)
+        Me.Label49.Size = New System.Drawing.Size(96, 18)
         Me.Label49.TabIndex = 6
         Me.Label49.Text = "N. Centri in X"
         Me.Label49.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2479,7 +2479,7 @@ Partial Class Form1
         Me.Label50.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label50.Location = New System.Drawing.Point(8, 50)
         Me.Label50.Name = "Label50"
-        Me.Label50.Size = New System.Drawing.Size(96, 16)
+        Me.Label50.Size = New System.Drawing.Size(96, 18)
         Me.Label50.TabIndex = 6
         Me.Label50.Text = "N. Centri in Y"
         Me.Label50.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2490,7 +2490,7 @@ Partial Class Form1
         Me.Label51.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label51.Location = New System.Drawing.Point(8, 74)
         Me.Label51.Name = "Label51"
-        Me.Label51.Size = New System.Drawing.Size(88, 16)
+        Me.Label51.Size = New System.Drawing.Size(88, 18)
         Me.Label51.TabIndex = 6
         Me.Label51.Text = "Passo (m)"
         Me.Label51.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2500,7 +2500,7 @@ Partial Class Form1
         Me.Label52.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label52.Location = New System.Drawing.Point(8, 131)
         Me.Label52.Name = "Label52"
-        Me.Label52.Size = New System.Drawing.Size(80, 16)
+        Me.Label52.Size = New System.Drawing.Size(80, 18)
         Me.Label52.TabIndex = 38
         Me.Label52.Text = "Punti Base"
         Me.Label52.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2511,7 +2511,7 @@ Partial Class Form1
         Me.Label53.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label53.Location = New System.Drawing.Point(8, 96)
         Me.Label53.Name = "Label53"
-        Me.Label53.Size = New System.Drawing.Size(88, 16)
+        Me.Label53.Size = New System.Drawing.Size(88, 18)
         Me.Label53.TabIndex = 6
         Me.Label53.Text = "Origine (x ; y)"
         Me.Label53.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2522,7 +2522,7 @@ Partial Class Form1
         Me.Label54.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label54.Location = New System.Drawing.Point(8, 148)
         Me.Label54.Name = "Label54"
-        Me.Label54.Size = New System.Drawing.Size(72, 16)
+        Me.Label54.Size = New System.Drawing.Size(72, 18)
         Me.Label54.TabIndex = 6
         Me.Label54.Text = "P1   (x ; y)"
         Me.Label54.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2533,7 +2533,7 @@ Partial Class Form1
         Me.Label55.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label55.Location = New System.Drawing.Point(8, 174)
         Me.Label55.Name = "Label55"
-        Me.Label55.Size = New System.Drawing.Size(72, 16)
+        Me.Label55.Size = New System.Drawing.Size(72, 18)
         Me.Label55.TabIndex = 6
         Me.Label55.Text = "P2   (x ; y)"
         Me.Label55.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
@@ -2568,7 +2568,7 @@ Partial Class Form1
         Me.Label56.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.Label56.Location = New System.Drawing.Point(8, 211)
         Me.Label56.Name = "Label56"
-        Me.Label56.Size = New System.Drawing.Size(112, 16)
+        Me.Label56.Size = New System.Drawing.Size(112, 18)
         Me.Label56.TabIndex = 6
         Me.Label56.Text = "Largh. Conci (m)"
         Me.Label56.TextAlign = System.Drawing.ContentAlignment.MiddleLeft

@@ -72,6 +72,10 @@ Public Class AttivazioneTests
                    Assert.True(f.GroupBox2.Visible)
                    Assert.True(f.Caselle_Dettali_GStab.Visible)
                    Assert.False(f.Caselle_Dettali_Locale.Visible)
+                   ' Mono draws no caption in a label shorter than its text.
+                   For Each c As Control In f.Panel_GStab.Controls
+                       If TypeOf c Is Label Then Assert.True(c.ClientSize.Height >= TextRenderer.MeasureText(c.Text, c.Font).Height, c.Name)
+                   Next
 
                    f.RB_Janbu.PerformClick()
                    Assert.True(Vedi_Janbu)

@@ -180,7 +180,8 @@ Public Class CalcoloTests
     <Fact>
     Public Sub Manuale_d_uso_si_apre_col_visualizzatore()
         ' The start command copies the manual into the install folder and puts stubs/ on PATH;
-        ' the test does the same, with an opener that notes what it was given.
+        ' the test does the same, with an opener that notes the path it was given, which must be
+        ' absolute: xdg-open takes the "C:" of a relative mapped path for a URL scheme.
         Dim radice = AppDomain.CurrentDomain.BaseDirectory
         Do Until File.Exists(Path.Combine(radice, "stubs", "cmd.exe"))
             radice = Path.GetDirectoryName(radice.TrimEnd(Path.DirectorySeparatorChar))
@@ -191,7 +192,7 @@ Public Class CalcoloTests
         Directory.CreateDirectory(apri)
         Dim nota = Path.Combine(apri, "aperto.txt")
         File.Delete(nota)
-        File.WriteAllText(Path.Combine(apri, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$PWD/$1"" > """ & nota & """" & vbLf)
+        File.WriteAllText(Path.Combine(apri, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > """ & nota & """" & vbLf)
         Process.Start("chmod", "+x """ & Path.Combine(apri, "xdg-open") & """").WaitForExit()
         Dim percorso = Environment.GetEnvironmentVariable("PATH")
         Environment.SetEnvironmentVariable("PATH", Path.Combine(radice, "stubs") & ":" & apri & ":" & percorso)
