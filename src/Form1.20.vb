@@ -52,6 +52,9 @@ Partial Public Class Form1
         ' Anchor forces exist only when the wall has anchors.
         ChB_Tir.Enabled = Risultati_Muro And i_tiranti = 1
         CB_MNT.Enabled = Risultati_Muro
+        ' A data change clears the internal forces, so MNT is unticked with them, as moving the
+        ' foundation edges does (Form1.17.vb).
+        If Not MNT_Elevazione_Calcolati Then CB_MNT.Checked = False
         ' The designer hides BT_CA; it is shown here and works once the wall is solved.
         BT_CA.Visible = True
         BT_CA.Enabled = Risultati_Muro
@@ -83,8 +86,34 @@ Partial Public Class Form1
             Vedi_Solo_COMB_di_Norma.Checked = True
         End If
 
+        ' With the current mode's results cleared, the grid and the detail row are emptied as
+        ' their fill routines leave them when nothing is calculated.
+        If Not Risultati Then
+            If GStab Then
+                Riempie_Campi_Verifiche_GStab()
+                Riempie_Dettaglio_Verifiche_Gstab()
+            Else
+                Riempie_Campi_Verifiche()
+                Riempie_Dettaglio_Verifiche()
+            End If
+        End If
+
         Scrive_Barra_Stato()
 
+        DisegnaOK = 1
+        PictureBox1.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Input Geometria's OK. Form3's own handler runs first and closes the dialog once it has
+    ''' made the geometry; the view is then fitted to the new wall as File › Apri fits it. A
+    ''' geometry that Form3 refuses leaves the dialog open and the zoom as it is.
+    ''' </summary>
+    Private Sub Form3_OK_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim Dialogo As Form = DirectCast(sender, Control).FindForm()
+        If Dialogo IsNot Nothing AndAlso Dialogo.Visible Then Exit Sub
+        Calcola_Limiti()
+        Ottimizza(PictureBox1.Width, PictureBox1.Height)
         DisegnaOK = 1
         PictureBox1.Refresh()
     End Sub
@@ -193,6 +222,8 @@ Partial Public Class Form1
     ''' current mode emptied, then the refresh shows the new captions and status bar.
     ''' </summary>
     Private Sub Cambia_Normativa(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' The seismic factors of the new edition, as Form1_Load takes them.
+        Form_Sisma.Estrai_Beta()
         Calcolato = 0
         Primo_Calcolo = 0
         Calcolato_Gstab = False

@@ -57,6 +57,8 @@ Partial Public Class Form1
             BT_MNT.Enabled = False
             ChB_MNT.Checked = False
             ChB_MNT.Enabled = False
+            ' In wall mode the combination choice serves only the envelopes (Form1_Activated).
+            GB_vedi_tutte_COMB.Visible = Modalita_Gstab Or Input_Gstab
         End If
         DisegnaOK = 1
         PictureBox1.Refresh()

@@ -610,6 +610,7 @@ Partial Public Class Form1
     '
     Private Sub MenuTipologico_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuTipologico.Click
         Dim New_Form3 As New Form3
+        AddHandler New_Form3.Button_OK.Click, AddressOf Form3_OK_Click
         New_Form3.Show()
     End Sub
     '

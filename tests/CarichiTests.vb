@@ -154,4 +154,54 @@ Public Class CarichiTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Ok_di_un_dialogo_svuota_la_griglia_fino_al_calcolo()
+        Dim f = Apri_E_Calcola()
+        Esegui(Sub()
+                   Assert.NotEqual("", f.SCIV_1.Text)
+                   f.MnuCarichi.PerformClick()
+                   Application.DoEvents()
+                   Dim d = Aperte(Of Form6)().Last()
+                   Attiva(d)
+                   d.ButtonOk.PerformClick()
+                   d.Close()
+               End Sub)
+        ' The main window comes back to the front and refreshes.
+        Principale()
+        Esegui(Sub()
+                   Assert.Equal(0, Calcolato)
+                   Assert.Equal("", f.SCIV_1.Text)
+                   Assert.Equal("", f.CAP_4.Text)
+                   Assert.Equal("-", f.FS_Sciv.Text)
+                   f.MenuSolve.PerformClick()
+                   Assert.NotEqual("", f.SCIV_1.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NTC08_dopo_il_sisma_di_NTC18_calcola()
+        Dim f = Apri_E_Calcola()
+        Esegui(Sub()
+                   f.Menu_Sisma.PerformClick()
+                   Application.DoEvents()
+                   Dim s = Aperte(Of Form_Sisma)().Last()
+                   s.TB_acc.Text = "0.10"
+                   ' Within the NTC08 limits for soil A (beta_m 0.20 of 0.10).
+                   s.TB_kh.Text = "0.0220"
+                   s.TB_kv.Text = "0.0110"
+                   Attiva(s)
+                   s.ButtonOK.PerformClick()
+                   Try
+                       f.Menu_NTC08.PerformClick()
+                       Dim n = Messaggi.Count
+                       f.MenuSolve.PerformClick()
+                       Assert.Empty(Messaggi.Skip(n))
+                       Assert.Equal(1, Calcolato)
+                       Assert.Equal(0.2F, Coeff_Beta)
+                   Finally
+                       f.Menu_NTC18.PerformClick()
+                   End Try
+               End Sub)
+    End Sub
+
 End Class

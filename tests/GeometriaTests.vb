@@ -114,6 +114,37 @@ Public Class GeometriaTests
     End Sub
 
     <Fact>
+    Public Sub Input_Geometria_mostra_il_nuovo_muro_intero()
+        Dim f = Principale()
+        Esegui(Sub()
+                   Svuota_Tutto()
+                   ' A zoom of the user's, away from where the new wall will stand.
+                   XminZoom = 50 : XmaxZoom = 60 : YminZoom = 50 : YmaxZoom = 55
+                   f.MenuTipologico.PerformClick()
+                   Application.DoEvents()
+                   Dim d = Application.OpenForms.OfType(Of Form3)().Last()
+                   d.TBox_BaseFond.Text = "1.00"
+                   d.TBox_HFond.Text = "0.60"
+                   d.TBox_Dente.Text = "0.80"
+                   d.TBox_HElev.Text = "4.00"
+                   d.TBox_STesta.Text = "0.40"
+                   d.TBox_Gamma.Text = "25.00"
+                   ' A base too narrow for toe and stem is refused: the dialog and the zoom stay.
+                   d.Button_OK.PerformClick()
+                   Application.DoEvents()
+                   Assert.True(d.Visible)
+                   Assert.Equal(50.0F, XminZoom)
+                   d.TBox_BaseFond.Text = "3.00"
+                   d.Button_OK.PerformClick()
+                   Application.DoEvents()
+                   Assert.False(d.Visible)
+                   Assert.True(XminZoom < X_Minimo_Muro And XmaxZoom > X_Massimo_Muro)
+                   Assert.True(YminZoom < Y_Minimo_Muro And YmaxZoom > Y_Massimo_Muro)
+                   Svuota_Tutto()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Edita_Coordinate_sposta_un_punto_e_aggiunge_un_materiale()
         Dim f = Principale()
         Esegui(Sub()

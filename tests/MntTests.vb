@@ -77,6 +77,31 @@ Public Class MntTests
     End Sub
 
     <Fact>
+    Public Sub Ok_di_un_dialogo_toglie_MNT_e_il_nuovo_calcolo_da_le_nuove_forze()
+        Dim f = Apri_Calcola_MNT()
+        Dim prima As Single
+        Esegui(Sub()
+                   prima = MOM_Sez(0, 1)
+                   f.MnuTerreno.PerformClick()
+                   Application.DoEvents()
+                   Dim d = Application.OpenForms.OfType(Of Form4)().Last()
+                   ' The first back layer's friction angle from 30 to 25 degrees.
+                   DirectCast(d.DataGridM.DataSource, Data.DataView).Table.Rows(0)(3) = "25"
+                   d.Button_OK.PerformClick()
+                   ' The refresh that the main window's activation runs.
+                   f.Form1_Activated(f, EventArgs.Empty)
+                   Assert.False(f.CB_MNT.Checked)
+                   Assert.False(f.BT_MNT.Enabled)
+                   Assert.False(f.GB_vedi_tutte_COMB.Visible)
+                   f.MenuSolve.PerformClick()
+                   f.CB_MNT.Checked = True
+                   ' The stem base moment is the new data's (-18.74 kNm before, -9.99 after).
+                   Assert.NotEqual(prima, MOM_Sez(0, 1), 1)
+                   Assert.True(f.GB_vedi_tutte_COMB.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Invil_calcola_gli_inviluppi_delle_combinazioni()
         Dim f = Apri_Calcola_MNT()
         Esegui(Sub()
