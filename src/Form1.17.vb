@@ -290,6 +290,8 @@ Salta_punti_terreno:
 
     Private Sub MenuPlot_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuPlot.Click
         Dim msgbox1 As MsgBoxResult
+        ' Mono leaves the controller of a preview or print on the document, so each starts plain.
+        PD_Risultati.PrintController = New Printing.StandardPrintController : PD_Schede_GSTAB.PrintController = New Printing.StandardPrintController
 
         If Modalita_Gstab = False Then
 

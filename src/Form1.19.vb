@@ -132,25 +132,25 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
         testo_prn = "MB Muro " & Versione_Programma
         font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Black
         start_x_prn = 0 : start_y_prn = -4
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         '-->Stampo il titoli generali
         testo_prn = Titolo1
         font_prn = "Arial Narrow" : dim_font_prn = 12 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Black
         start_x_prn = 3 : start_y_prn = 3
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         testo_prn = Titolo2
         stl_font_prn = FontStyle.Regular : start_x_prn = 3 : start_y_prn = 8
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         testo_prn = Titolo3
         stl_font_prn = FontStyle.Regular : start_x_prn = 3 : start_y_prn = 13
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         testo_prn = Titolo4
         stl_font_prn = FontStyle.Regular : start_x_prn = 3 : start_y_prn = 18
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         '-->Traccio il control-points
         myPen.Color = Drawing.Color.Black : myPen.Width = 0.1 : myPen.DashStyle = Drawing2D.DashStyle.Solid
@@ -167,7 +167,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             ' Two lines: the combination number, then its description.
             testo_prn = "COMBINAZIONE DI CARICO N. " & Format(Comb_Scelta, "#") & ":" & vbCrLf & Comb_Description(Comb_Scelta)
         End If
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         ' With CB_MNT checked the soil legends are skipped, and drawing resumes at the section
         ' (label 50).
@@ -181,7 +181,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             testo_prn = "STRATI DI MONTE"
             font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Black
             start_x_prn = 155 : start_y_prn = 26
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
             For i = 1 To Numstrati
                 ' Each layer block takes 12 mm, starting at 30 mm. Layers 1 to 8 therefore end
@@ -189,7 +189,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 start_x_prn = 160 : start_y_prn = 30 + (i - 1) * 12
                 testo_prn = "STRATO N." & Format(i, "##")
                 font_prn = "Arial Narrow" : dim_font_prn = 6 : stl_font_prn = FontStyle.Underline : colore_font_prn = Brushes.Black
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
                 ' Before the first calculation the raw soil values are listed; after it, the
                 ' design values from the D1 or D2 arrays.
@@ -242,14 +242,14 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 End If
                 font_prn = "Arial Narrow" : dim_font_prn = 6 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Black
                 start_y_prn = start_y_prn + 3
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
             Next i
 
             '-->STABILIMENTO LE COSTANTI PER IL FALSO TERRENO
             testo_prn = "STRATO FONDAZIONE"
             font_prn = "Arial Narrow" : dim_font_prn = 6 : stl_font_prn = FontStyle.Underline : colore_font_prn = Brushes.Black
             start_x_prn = 157 : start_y_prn = 130
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
             ' The foundation layer has no design arrays here. Its design values are computed on
             ' the spot from the M1_ or M2_ coefficients, using the same switch as the layers
@@ -284,7 +284,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             font_prn = "Arial Narrow" : dim_font_prn = 6 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Black
             ' The values follow 3 mm under the heading fixed at 130 mm.
             start_x_prn = 160 : start_y_prn = start_y_prn + 3
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
             '-->STRATI DI VALLE
             If Considera_Terreno_Anteriore = True Then
@@ -294,13 +294,13 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     ' Valley legends go on the left edge, starting at 45 mm, at the same 12 mm per
                     ' layer.
                     start_x_prn = 2 : start_y_prn = 45
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
                     For i = 1 To Numstrati_Ant
                         start_x_prn = 4 : start_y_prn = 49 + (i - 1) * 12
                         testo_prn = "STRATO N." & Format(i, "##")
                         font_prn = "Arial Narrow" : dim_font_prn = 6 : stl_font_prn = FontStyle.Underline : colore_font_prn = Brushes.Black
-                        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
                         '-->INSEICO GSTAB
                         If Primo_Calcolo_Gstab = False Then
@@ -347,7 +347,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                         End If
                         font_prn = "Arial Narrow" : dim_font_prn = 6 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Black
                         start_y_prn = start_y_prn + 3
-                        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
                     Next i
 
                 End If
@@ -444,7 +444,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 font_prn = "Arial Narrow" : dim_font_prn = 10 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Black
                 start_x_prn = xmax * sclx - 3 : start_y_prn = (y1q_strato + y2q_strato) / 2 * sclx + 2
                 ' A single layer gets no number.
-                If Numstrati > 1 Then e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                If Numstrati > 1 Then Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
             Next i
         End If
 
@@ -542,7 +542,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     testo_prn = i.ToString
                     font_prn = "Arial Narrow" : dim_font_prn = 10 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Black
                     start_x_prn = xmin * sclx + 0 : start_y_prn = (y1q_strato_ant + y2q_strato_ant) / 2 * sclx + 2
-                    If Numstrati_Ant > 1 Then e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    If Numstrati_Ant > 1 Then Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 Next i
             End If
         End If
@@ -580,7 +580,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             e.Graphics.DrawLine(myPen, x_plot_aux, -y_plot_aux, xb_plot_aux, -yb_plot_aux)
             testo_prn = "WL" : font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Blue
             start_x_prn = xmax * sclx - 10 : start_y_prn = hw_plot * sclx + 3.5
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
         Else
             Dim travettura_base_muro As Single
             ' A negative Hw is drawn across the whole section, but only when its depth does not
@@ -592,7 +592,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 e.Graphics.DrawLine(myPen, x_plot_aux, -y_plot_aux, xb_plot_aux, -yb_plot_aux)
                 testo_prn = "WL" : font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Blue
                 start_x_prn = xmax * sclx - 10 : start_y_prn = hw_plot * sclx + 3.5
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
             End If
         End If
 
@@ -631,7 +631,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             e.Graphics.DrawLine(myPen, x_plot_aux, -y_plot_aux, xb_plot_aux, -yb_plot_aux)
             testo_prn = "WL" : font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Blue
             start_x_prn = xmin * sclx - 0 : start_y_prn = hwA_plot * sclx + 3.5
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
         End If
 
         If i_micro <> 0 Then '-->Palo di micropali presente
@@ -798,14 +798,14 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     testo_prn = str_tx_print : font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Brown
                     If FX(i_print) > 0 Then
                         start_x_prn = xb_plot_aux + 2 : start_y_prn = yb_plot_aux + 2
-                        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                     End If
                     If FX(i_print) < 0 Then
                         ' Labels of negative forces go left of the arrow tip, shifted by an
                         ' estimate of 1.5 mm per character. A force of exactly 0 gets a
                         ' zero-length line and no label.
                         start_x_prn = xb_plot_aux - Len(testo_prn) * 1.5 : start_y_prn = yb_plot_aux + 2
-                        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                     End If
                 Next i_print
             End If
@@ -894,7 +894,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     testo_prn = str_ty_print : font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Brown
                     ' Vertical force labels always go right of the tip, whatever the sign.
                     start_x_prn = xb_plot_aux + 2 : start_y_prn = yb_plot_aux + 2
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 Next i_print
             End If
         End If
@@ -1001,7 +1001,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     e.Graphics.DrawArc(myPen, x0_cerchio, -y0_cerchio, 2 * (R_cerchio), 2 * (R_cerchio), Angolo_Partenza_Cerchio, Angolo_Arco_Cerchio)
                     testo_prn = str_mom_print : font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Brown
                     start_x_prn = x0_cerchio - Len(str_mom_print) * 1.5 : start_y_prn = y0_cerchio - R_cerchio + 1.5
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 Next i_print
             End If
         End If
@@ -1089,7 +1089,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
 
                     start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                     start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 End If
 
                 If Calcolato_Gstab = True Then
@@ -1224,7 +1224,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                             testo_prn = str2_print : font_prn = "Arial Narrow" : dim_font_prn = 9 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Brown
                             start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                             start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                         End If
                     End If
 
@@ -1332,7 +1332,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                             testo_prn = str2_print : font_prn = "Arial Narrow" : dim_font_prn = 9 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Brown
                             start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                             start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                         End If
                     End If
 
@@ -1396,7 +1396,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 testo_prn = str2_print : font_prn = "Arial Narrow" : dim_font_prn = 9 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Brown
                 start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                 start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
             End If
 
             If Considera_Terreno_Anteriore = True Then 'SONO SUL TERRENO DA A FINO A Q SIN.DI U
@@ -1426,7 +1426,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 testo_prn = str2_print : font_prn = "Arial Narrow" : dim_font_prn = 9 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Brown
                 start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                 start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
             End If
 
         End If
@@ -1542,7 +1542,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     testo_prn = str2_print : font_prn = "Arial Narrow" : dim_font_prn = 9 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Brown
                     start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                     start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 End If
 
                 If Considera_Terreno_Anteriore = True Then 'SONO SUL TERRENO DA a A FINO A Q sin U
@@ -1571,7 +1571,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     testo_prn = str2_print : font_prn = "Arial Narrow" : dim_font_prn = 9 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.Brown
                     start_x_prn = (x1_s + x2_s) / 2 * sclx : start_y_prn = ((y1_s + y2_s) / 2 + dis_max_y) * sclx
                     start_x_prn = start_x_prn - Len(str2_print) * 1.5 / 2 : start_y_prn = start_y_prn + 5
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 End If
             End If
         End If
@@ -1597,7 +1597,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             font_prn = "Arial Narrow" : dim_font_prn = 8 : stl_font_prn = FontStyle.Regular : colore_font_prn = Brushes.Black
             start_x_prn = (x_plot_aux + xb_plot_aux) / 2 : start_y_prn = y_plot_aux
             start_x_prn = start_x_prn - Len(quota_str) * 1.5 / 2 : start_y_prn = start_y_prn + 4
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
 
             myPen.Color = Drawing.Color.Black : myPen.Width = 0.1 : myPen.DashStyle = Drawing2D.DashStyle.Solid
             myPen.StartCap = Drawing2D.LineCap.NoAnchor : myPen.EndCap = Drawing2D.LineCap.NoAnchor
@@ -1664,7 +1664,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 testo_prn = Format(k, "##")
                 font_prn = "Arial Narrow" : dim_font_prn = 10 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.DarkOrange
                 start_x_prn = Xg_massa_Terreno(k) * sclx - 1 : start_y_prn = Yg_Massa_Terreno(k) * sclx + 1.5
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
             Next k
 
         End If
@@ -1687,7 +1687,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     testo_prn = Format(Num_Aree_Terreno + k, "##")
                     font_prn = "Arial Narrow" : dim_font_prn = 10 : stl_font_prn = FontStyle.Bold : colore_font_prn = Brushes.DarkOrange
                     start_x_prn = Xg_massa_TerrenoA(k) * sclx - 1 : start_y_prn = Yg_Massa_TerrenoA(k) * sclx + 1.5
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 Next k
             End If
         End If
@@ -1887,7 +1887,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 ' The demo build shows a dash instead of the value.
                 If Versione_DEMO = 1 Then str2_print = " - "
                 str2_print = "Fellenius: Fs min = " & str2_print
-                e.Graphics.DrawString(str2_print, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, str2_print, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
                 e.Graphics.Restore(graphicsState)
             End If
 
@@ -1943,7 +1943,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 Mid$(str2_print, Len(str2_print) - 3, 1) = "." '-->Vado sempre a tre cifre decimali
                 If Versione_DEMO = 1 Then str2_print = " - "
                 str2_print = "Bishop: Fs min = " & str2_print
-                e.Graphics.DrawString(str2_print, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, str2_print, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
                 e.Graphics.Restore(graphicsState)
             End If
 
@@ -1999,7 +1999,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 Mid$(str2_print, Len(str2_print) - 3, 1) = "." '-->Vado sempre a tre cifre decimali
                 If Versione_DEMO = 1 Then str2_print = " - "
                 str2_print = "Janbu: Fs min = " & str2_print
-                e.Graphics.DrawString(str2_print, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, str2_print, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
                 e.Graphics.Restore(graphicsState)
             End If
 
@@ -2074,7 +2074,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     If Len(testo_prn) = 3 Then start_x_prn = start_x_prn * sclx - 2
 
                     start_y_prn = start_y_prn * sclx + 2
-                    e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
+                    Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, -start_y_prn)
                 Next k
 
             End If
@@ -2096,7 +2096,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             start_x_prn = 110 : start_y_prn = 1
             testo_prn = "(Superfici con Fs min)"
             'Scrivo il titolo della verifica
-            e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+            Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
             start_y_prn = start_y_prn + 1
 
             For Each item In Collez_Comb
@@ -2115,7 +2115,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     If Comb_Scelta = 4 Then colore_font_prn = Brushes.Green
                     If Comb_Scelta = 5 Then colore_font_prn = Brushes.Blue
                 End If
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
             Next
         End If
 
@@ -2134,7 +2134,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             testo_prn = "DETTAGLI CALCOLO FATTORE DI SICUREZZA (Metodo di " & metodo_combo_checked & " )"
         End If
         'Scrivo il titolo della verifica
-        e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+        Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
 
         Dim parola_prn As String
         If Calcolato_Gstab = False Then
@@ -2459,7 +2459,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     End If
                 End If
                 testo_prn = testo_prn & "------------------------------------------------------------" & vbCrLf
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
             End If
             If Vedi_Bishop = True Then
                 ' Same order rule as for Fellenius: the sums below read the Mrib_ and Mstab_
@@ -2570,7 +2570,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     End If
                 End If
                 testo_prn = testo_prn & "------------------------------------------------------------" & vbCrLf
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
             End If
 
             If Vedi_Janbu = True Then
@@ -2672,7 +2672,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                     End If
                 End If
                 testo_prn = testo_prn & "------------------------------------------------------------" & vbCrLf
-                e.Graphics.DrawString(testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
+                Scrivi_Testo(e.Graphics, testo_prn, New System.Drawing.Font(font_prn, dim_font_prn, stl_font_prn), colore_font_prn, start_x_prn, start_y_prn)
             End If
 
         End If

@@ -327,7 +327,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             End If
         Next i
         Dim testo As String = prefisso & Format(Abs(q), "0.00").Replace(",", ".") & " " & unita
-        g.DrawString(testo, fnt, Brushes.Brown, (px(x1) + px(x2) - g.MeasureString(testo, fnt).Width) / 2, (py(y1) + py(y2)) / 2 - h - 18)
+        Scrivi_Testo(g, testo, fnt, Brushes.Brown, (px(x1) + px(x2) - g.MeasureString(testo, fnt).Width) / 2, (py(y1) + py(y2)) / 2 - h - 18)
     End Sub
 
     ''' <summary>
@@ -389,7 +389,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 pol(2) = New PointF(px(x2_Segm(i)) + S2(NC, i) * sP, py(y2_Segm(i))) : pol(3) = New PointF(px(x2_Segm(i)), py(y2_Segm(i)))
                 g.DrawPolygon(myPen, pol)
             Next i
-            If N_Segmenti > 0 Then g.DrawString(Format(S1(NC, 1), "0.00").Replace(",", ".") & " " & u_press, fnt, Brushes.DarkRed, px(x1_Segm(1)) + S1(NC, 1) * sP + 3, py(y1_Segm(1)) - 6)
+            If N_Segmenti > 0 Then Scrivi_Testo(g, Format(S1(NC, 1), "0.00").Replace(",", ".") & " " & u_press, fnt, Brushes.DarkRed, px(x1_Segm(1)) + S1(NC, 1) * sP + 3, py(y1_Segm(1)) - 6)
             If valle Then
                 For i = 1 To Nro_SegmA
                     pol(0) = New PointF(px(XminMuro), py(y1_SegmA(i))) : pol(1) = New PointF(px(XminMuro) - SV1(NC, i) * sP, py(y1_SegmA(i)))
@@ -404,13 +404,13 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
             For i = 1 To N_Segmenti
                 If FT(NC, i) = 0 Then Continue For
                 Disegna_Freccia(g, myPen, px(PXs(NC, i)) + FXs(NC, i) * sS, py(PYs(NC, i)) - FYs(NC, i) * sS, px(PXs(NC, i)), py(PYs(NC, i)))
-                g.DrawString(Format(FT(NC, i), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.Red, px(PXs(NC, i)) + FXs(NC, i) * sS + 3, py(PYs(NC, i)) - FYs(NC, i) * sS - 6)
+                Scrivi_Testo(g, Format(FT(NC, i), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.Red, px(PXs(NC, i)) + FXs(NC, i) * sS + 3, py(PYs(NC, i)) - FYs(NC, i) * sS - 6)
             Next i
             If valle Then
                 For i = 1 To Nro_SegmA
                     If FTV(NC, i) = 0 Then Continue For
                     Disegna_Freccia(g, myPen, px(PXV(NC, i)) - FXV(NC, i) * sS, py(PYV(NC, i)), px(PXV(NC, i)), py(PYV(NC, i)))
-                    g.DrawString(Format(FTV(NC, i), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.Red, px(PXV(NC, i)) - FXV(NC, i) * sS - 50, py(PYV(NC, i)) - 14)
+                    Scrivi_Testo(g, Format(FTV(NC, i), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.Red, px(PXV(NC, i)) - FXV(NC, i) * sS - 50, py(PYV(NC, i)) - 14)
                 Next i
             End If
         End If
@@ -436,7 +436,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 For i = 1 To nW
                     If WT(NC, i) = 0 Then Continue For
                     Disegna_Freccia(g, myPen, px(WPX(NC, i)) + WFX(NC, i) * sS, py(WPY(NC, i)) - WFY(NC, i) * sS, px(WPX(NC, i)), py(WPY(NC, i)))
-                    g.DrawString(Format(WT(NC, i), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.Blue, px(WPX(NC, i)) + WFX(NC, i) * sS + 3, py(WPY(NC, i)) - 6)
+                    Scrivi_Testo(g, Format(WT(NC, i), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.Blue, px(WPX(NC, i)) + WFX(NC, i) * sS + 3, py(WPY(NC, i)) - 6)
                 Next i
                 If HwA > 0 And NC <= 7 And SWV_Tot IsNot Nothing Then
                     If SWV_Tot(NC) <> 0 Then
@@ -455,7 +455,7 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 Dim xR As Single = X(1, 1) + X_RISULTANTE(NC), sR As Single = 80 / Rmax
                 myPen.Color = Color.DarkViolet : myPen.Width = 3
                 Disegna_Freccia(g, myPen, px(xR) + RISULTANTE_H(NC) * sR, py(0) - RISULTANTE_V(NC) * sR, px(xR), py(0))
-                g.DrawString("R= " & Format(RISULTANTE(NC), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.DarkViolet, px(xR) + RISULTANTE_H(NC) * sR + 4, py(0) - RISULTANTE_V(NC) * sR - 6)
+                Scrivi_Testo(g, "R= " & Format(RISULTANTE(NC), "0.00").Replace(",", ".") & " " & u_forza, fnt, Brushes.DarkViolet, px(xR) + RISULTANTE_H(NC) * sR + 4, py(0) - RISULTANTE_V(NC) * sR - 6)
             End If
         End If
         '-->TENSIONI IN FONDAZIONE (sotto il piano di posa, la maggiore lunga 40 pixel)
@@ -468,8 +468,8 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
                 pol(0) = New PointF(px(xv), py(0)) : pol(1) = New PointF(px(xv), py(0) + SigmaT_Valle(NC) * sT)
                 pol(2) = New PointF(px(xm), py(0) + SigmaT_Monte(NC) * sT) : pol(3) = New PointF(px(xm), py(0))
                 g.DrawPolygon(myPen, pol)
-                g.DrawString(Format(SigmaT_Valle(NC), "0.00").Replace(",", ".") & " " & u_press, fnt, Brushes.DarkGreen, px(xv) - 20, py(0) + SigmaT_Valle(NC) * sT + 2)
-                g.DrawString(Format(SigmaT_Monte(NC), "0.00").Replace(",", ".") & " " & u_press, fnt, Brushes.DarkGreen, px(xm) - 20, py(0) + SigmaT_Monte(NC) * sT + 14)
+                Scrivi_Testo(g, Format(SigmaT_Valle(NC), "0.00").Replace(",", ".") & " " & u_press, fnt, Brushes.DarkGreen, px(xv) - 20, py(0) + SigmaT_Valle(NC) * sT + 2)
+                Scrivi_Testo(g, Format(SigmaT_Monte(NC), "0.00").Replace(",", ".") & " " & u_press, fnt, Brushes.DarkGreen, px(xm) - 20, py(0) + SigmaT_Monte(NC) * sT + 14)
             End If
         End If
     End Sub

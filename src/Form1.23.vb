@@ -104,11 +104,19 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
     ''' Draws text in Arial Narrow at (x, y) mm in the current page transform.
     ''' </summary>
     Private Sub Scheda_Testo(ByVal g As Graphics, ByVal testo As String, ByVal dim_font As Single, ByVal stile As FontStyle, ByVal colore As Brush, ByVal x As Single, ByVal y As Single, Optional ByVal font_nome As String = "Arial Narrow")
-        ' The point is set by a translation and the text drawn at (0, 0): Mono's GDI+ places the
-        ' point of DrawString in device pixels when the page unit is not the pixel.
+        Scrivi_Testo(g, testo, New System.Drawing.Font(font_nome, dim_font, stile), colore, x, y)
+    End Sub
+
+    ''' <summary>
+    ''' Draws text as g.DrawString does, with the point set by a translation and the text drawn at
+    ''' (0, 0): Mono's GDI+ places the point of DrawString in device pixels when the page unit is
+    ''' not the pixel, and on its printer graphics a string drawn at a non-zero point falls off the
+    ''' page. The sheets and the window's routines that they share draw their text with it.
+    ''' </summary>
+    Private Sub Scrivi_Testo(ByVal g As Graphics, ByVal testo As String, ByVal fnt As Font, ByVal colore As Brush, ByVal x As Single, ByVal y As Single)
         Dim stato As GraphicsState = g.Save()
         g.TranslateTransform(x, y)
-        g.DrawString(testo, New System.Drawing.Font(font_nome, dim_font, stile), colore, 0, 0)
+        g.DrawString(testo, fnt, colore, 0, 0)
         g.Restore(stato)
     End Sub
 

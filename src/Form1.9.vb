@@ -622,6 +622,8 @@ Partial Public Class Form1
     Private Sub MenuAnteprima_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuAnteprima.Click
         ' The document to preview depends on the mode. Gstab mode previews the stability sheets,
         ' and the normal mode previews the wall results.
+        ' Mono leaves the controller of a preview or print on the document, so each starts plain.
+        PD_Risultati.PrintController = New Printing.StandardPrintController : PD_Schede_GSTAB.PrintController = New Printing.StandardPrintController
         If Modalita_Gstab = False Then
             PrintPreviewDialog1.Document = PD_Risultati
             PrintPreviewDialog1.WindowState = FormWindowState.Maximized

@@ -1,5 +1,6 @@
 Imports System.Drawing
 Imports System.Drawing.Printing
+Imports System.Linq
 Imports System.Reflection
 
 ''' <summary>
@@ -47,6 +48,58 @@ Public Class SchedaTests
                    Next
                    Assert.Equal("-", f.FS_Rib.Text)
                    Assert.Matches("RIBALTAMENTO +\[kNm\] +-- +-- +-- +--", testo4)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Stampa_dopo_anteprima_parte_da_un_controller_semplice()
+        Dim f = Apri_E_Calcola()
+        Esegui(Sub()
+                   ' The controller that Mono's preview leaves on the document.
+                   f.PD_Risultati.PrintController = New PreviewPrintController()
+                   ' The user cancels the print dialog.
+                   Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+                   AddHandler t.Tick, Sub()
+                                          For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                              d.Close()
+                                          Next
+                                      End Sub
+                   t.Start()
+                   f.MenuPlot.PerformClick()
+                   t.Stop()
+                   Assert.IsType(Of StandardPrintController)(f.PD_Risultati.PrintController)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Scheda_stabilita_globale_scrive_il_titolo_al_suo_posto()
+        Dim f = Principale()
+        Esegui(Sub()
+                   Apri(f, "campione.inp")
+                   f.Menu_GStab.PerformClick()
+                   Try
+                       Dim b As New Bitmap(827, 1169)
+                       b.SetResolution(100, 100)
+                       Dim pagina As New Rectangle(0, 0, 827, 1169)
+                       Using g = Graphics.FromImage(b)
+                           g.Clear(Color.White)
+                           Dim e As New PrintPageEventArgs(g, pagina, pagina, New PageSettings())
+                           GetType(PrintDocument).GetMethod("OnPrintPage", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.PD_Schede_GSTAB, {e})
+                       End Using
+                       ' The dark blue heading at (3, 26) mm from the frame corner at (15, 15) mm,
+                       ' 100 dpi: from (71, 161) pixels, one 10-point line.
+                       Dim blu = 0
+                       For cx = 71 To 390
+                           For cy = 158 To 185
+                               Dim c = b.GetPixel(cx, cy)
+                               If c.B > 90 And c.R < 80 And c.G < 80 Then blu += 1
+                           Next
+                       Next
+                       Assert.True(blu > 100, blu.ToString())
+                   Finally
+                       If Modalita_Gstab Or Input_Gstab Then f.Menu_GStab.PerformClick()
+                       If Modalita_Gstab Or Input_Gstab Then f.Menu_GStab.PerformClick()
+                   End Try
                End Sub)
     End Sub
 
