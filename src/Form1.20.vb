@@ -218,8 +218,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Common end of the two NTC menus: results cleared as Form9 does on confirm, the grid of the
-    ''' current mode emptied, then the refresh shows the new captions and status bar.
+    ''' Common end of the two NTC menus: results cleared as Form9 does on confirm, then the refresh
+    ''' empties the grid of the current mode and shows the new captions and status bar.
     ''' </summary>
     Private Sub Cambia_Normativa(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The seismic factors of the new edition, as Form1_Load takes them.
@@ -230,13 +230,6 @@ Partial Public Class Form1
         Primo_Calcolo_Gstab = False
         CB_MNT.Checked = False
         Comb1.Checked = True
-        If Not Modalita_Gstab Then
-            Call Riempie_Campi_Verifiche()
-            Call Riempie_Dettaglio_Verifiche()
-        Else
-            Call Riempie_Campi_Verifiche_GStab()
-            Call Riempie_Dettaglio_Verifiche_Gstab()
-        End If
         Call Form1_Activated(sender, e)
     End Sub
 
