@@ -430,14 +430,14 @@ Verifiche_GStab:
     End Sub
 
     Private Sub Form1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        ' Sizes are read from Form.ActiveForm, so this form is activated first.
+        ' Sizes are read from this form, which is activated first.
         Activate()
         ' Layout changes happen only when ridimensiona is 1.
         If ridimensiona = 1 Then
             ' Picture size is the form size less fixed margins. A 1200×800 form gives a 775×500
             ' picture, Panel3 at top 700 and width 1160.
-            PictureBox1.Width = Form.ActiveForm.Width - 425
-            PictureBox1.Height = Form.ActiveForm.Height - 300
+            PictureBox1.Width = Me.Width - 425
+            PictureBox1.Height = Me.Height - 300
             Lbl_Curve.Left = PictureBox1.Left + 5
             ' The label sits 22 px above the picture's bottom edge, inside the picture area.
             Lbl_Curve.Top = PictureBox1.Top + PictureBox1.Height - 22
@@ -451,10 +451,10 @@ Verifiche_GStab:
             Label40.Top = PictureBox1.Top + PictureBox1.Height + 30
             GB_vedi_tutte_COMB.Top = PictureBox1.Top + PictureBox1.Height + 5
 
-            Panel2.Width = Form.ActiveForm.Width - 425
+            Panel2.Width = Me.Width - 425
             Panel3.Left = 10
-            Panel3.Top = Form.ActiveForm.Height - 100
-            Panel3.Width = Form.ActiveForm.Width - 40
+            Panel3.Top = Me.Height - 100
+            Panel3.Width = Me.Width - 40
             DisegnaOK = 1
             ' Ottimizza receives the new picture size before the repaint.
             Ottimizza(PictureBox1.Width, PictureBox1.Height)
