@@ -529,6 +529,7 @@ Caso_4:
         ' Fatt_sic_Rib(5) are not read. The same condition is tested again for row 5.
         If Normativa = "NTC18" And Spinte_ko = 0 Then
             RIB_4.Text = "-"
+            RIB_4.ForeColor = Color.Black
         Else
             RIB_4.Text = Format(Fatt_sic_Rib(4), "###0.00")
             Mid(RIB_4.Text, Len(RIB_4.Text) - 2, 1) = "."
@@ -537,6 +538,7 @@ Caso_4:
         End If
         If Normativa = "NTC18" And Spinte_ko = 0 Then
             RIB_5.Text = "-"
+            RIB_5.ForeColor = Color.Black
         Else
             RIB_5.Text = Format(Fatt_sic_Rib(5), "###0.00")
             Mid(RIB_5.Text, Len(RIB_5.Text) - 2, 1) = "."
