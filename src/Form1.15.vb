@@ -457,8 +457,10 @@ Partial Public Class Form1
                                 End If
 
                                 ' The combined ko pressures for Num_comb follow the stress tables.
-                                Testo = Testo + Scrivi_Intestazione_pressioni_ko()
-                                Testo = Testo + Scrivi_PRESSIONI_Combinazioni_ko(Num_comb)
+                                If Num_comb <> 3 Or (Num_comb = 3 And Normativa = "NTC18") Then
+                                    Testo = Testo + Scrivi_Intestazione_pressioni_ko()
+                                    Testo = Testo + Scrivi_PRESSIONI_Combinazioni_ko(Num_comb)
+                                End If
 
                                 If Considera_Terreno_Anteriore = True And Considera_Resistenza_Passiva = True Then
                                     If Num_comb <> 3 Or (Num_comb = 3 And Normativa = "NTC18") Then
@@ -470,8 +472,10 @@ Partial Public Class Form1
                                         Testo = Testo & vbNewLine
                                     End If
 
-                                    Testo = Testo + Scrivi_Intestazione_pressioni_ko_VALLE()
-                                    Testo = Testo + Scrivi_PRESSIONI_VALLE_Combinazioni_ko((Num_comb))
+                                    If Num_comb <> 3 Or (Num_comb = 3 And Normativa = "NTC18") Then
+                                        Testo = Testo + Scrivi_Intestazione_pressioni_ko_VALLE()
+                                        Testo = Testo + Scrivi_PRESSIONI_VALLE_Combinazioni_ko((Num_comb))
+                                    End If
                                 End If
                             End If
 
@@ -505,8 +509,10 @@ Partial Public Class Form1
                                     Testo = Testo & vbNewLine
                                 End If
 
-                                Testo = Testo + Scrivi_Intestazione_pressioni_ko()
-                                Testo = Testo + Scrivi_PRESSIONI_Combinazioni_ko(Num_comb)
+                                If Num_comb <> 3 Or (Num_comb = 3 And Normativa = "NTC08") Then
+                                    Testo = Testo + Scrivi_Intestazione_pressioni_ko()
+                                    Testo = Testo + Scrivi_PRESSIONI_Combinazioni_ko(Num_comb)
+                                End If
 
                                 If Considera_Terreno_Anteriore = True And Considera_Resistenza_Passiva = True Then
                                     If Num_comb <> 3 Or (Num_comb = 3 And Normativa = "NTC08") Then
@@ -518,8 +524,10 @@ Partial Public Class Form1
                                         Testo = Testo & vbNewLine
                                     End If
 
-                                    Testo = Testo + Scrivi_Intestazione_pressioni_ko_VALLE()
-                                    Testo = Testo + Scrivi_PRESSIONI_VALLE_Combinazioni_ko((Num_comb))
+                                    If Num_comb <> 3 Or (Num_comb = 3 And Normativa = "NTC08") Then
+                                        Testo = Testo + Scrivi_Intestazione_pressioni_ko_VALLE()
+                                        Testo = Testo + Scrivi_PRESSIONI_VALLE_Combinazioni_ko((Num_comb))
+                                    End If
                                 End If
                             End If
                         End If
