@@ -178,6 +178,8 @@ Partial Public Class Form1
 			
 			Panel_GStab.Visible = False
 			Leggi_Origine_Maglia = False
+			Leggi_Punto_Base_1 = False
+			Leggi_Punto_Base_2 = False
 			PictureBox1.Cursor = Cursors.Default
 			Input_Gstab = False
 			ToolBar2Gstab.Pushed = False
