@@ -223,13 +223,13 @@ Partial Public Class Form1
 
         Vedi_SpH2O = 0
         Chk_Sw.Checked = False
-        Chk_Pw.Enabled = False
+        Chk_Sw.Enabled = False
         Vedi_PrH2O = 1
         Chk_Pw.Checked = True
         Chk_Pw.Enabled = False
 
         Vedi_Tensioni_in_Fondazione = 0
-        Chk_St.Checked = True
+        Chk_St.Checked = False
         Chk_St.Enabled = False
 
         CB_MNT.Checked = False
