@@ -409,10 +409,13 @@ Partial Public Class Form1
             ' drawn straight onto the control and is not kept, so the next repaint erases it.
             DisegnaOK = 1
             PictureBox1.Refresh()
-            PictureBox1.CreateGraphics.DrawLine(Pen3, x1, y1, xx, y1)
-            PictureBox1.CreateGraphics.DrawLine(Pen3, xx, y1, xx, yy)
-            PictureBox1.CreateGraphics.DrawLine(Pen3, xx, yy, x1, yy)
-            PictureBox1.CreateGraphics.DrawLine(Pen3, x1, yy, x1, y1)
+            Using g As Graphics = PictureBox1.CreateGraphics
+                g.DrawLine(Pen3, x1, y1, xx, y1)
+                g.DrawLine(Pen3, xx, y1, xx, yy)
+                g.DrawLine(Pen3, xx, yy, x1, yy)
+                g.DrawLine(Pen3, x1, yy, x1, y1)
+            End Using
+            Pen3.Dispose()
         End If
         If clik_zoom = 4 Then
             Punto = New Point
@@ -447,7 +450,7 @@ Partial Public Class Form1
             ax = Punto.X - (PictureBox1.Left + Form.ActiveForm.Left + BordoX)
             ay = Form.ActiveForm.Top + PictureBox1.Top + PictureBox1.Height + BordoY - Punto.Y
             ax = ax / scX + XminZoom
-            ay = ay / scX + YminZoom
+            ay = ay / scY + YminZoom
             Dim punt_str As String
             ' Format follows the current culture and may write "," as the decimal separator. The
             ' character third from the end is always that separator, and it is replaced with "."
@@ -469,7 +472,7 @@ Partial Public Class Form1
             ax = Punto.X - (PictureBox1.Left + Form.ActiveForm.Left + BordoX)
             ay = Form.ActiveForm.Top + PictureBox1.Top + PictureBox1.Height + BordoY - Punto.Y
             ax = ax / scX + XminZoom
-            ay = ay / scX + YminZoom
+            ay = ay / scY + YminZoom
             ' Within 10 pixels of X(1,1)/Y(1,1) or X(1,2)/Y(1,2), the point snaps to that node. If
             ' both nodes are in range, the second check wins.
             If Abs(ax - X(1, 1)) <= 10 / scX And Abs(ay - Y(1, 1)) <= 10 / scY Then
@@ -495,7 +498,7 @@ Partial Public Class Form1
             ax = Punto.X - (PictureBox1.Left + Form.ActiveForm.Left + BordoX)
             ay = Form.ActiveForm.Top + PictureBox1.Top + PictureBox1.Height + BordoY - Punto.Y
             ax = ax / scX + XminZoom
-            ay = ay / scX + YminZoom
+            ay = ay / scY + YminZoom
             If Abs(ax - X(1, 1)) <= 10 / scX And Abs(ay - Y(1, 1)) <= 10 / scY Then
                 ax = X(1, 1)
                 ay = Y(1, 1)
