@@ -416,12 +416,17 @@ Public Class Form2
         e.Graphics.DrawLine(PenF, 30, 0, 30, 30)
         e.Graphics.DrawLine(PenF, 30, 30, 0, 30)
         e.Graphics.DrawLine(PenF, 0, 30, 0, 0)
-        e.Graphics.DrawString(CStr(N_materiale), New Font("Arial", 15, FontStyle.Bold), Brushes.Red, 2, 2)
+        Dim fnt As New Font("Arial", 15, FontStyle.Bold)
+        e.Graphics.DrawString(CStr(N_materiale), fnt, Brushes.Red, 2, 2)
+        fnt.Dispose()
+        penR.Dispose()
+        pen.Dispose()
 
     End Sub
 
     Private Sub ButtonApplica_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonApplica.Click
-        Aggiorna_Dati()
+        Me.BindingContext(DT1).EndCurrentEdit()
+        DataGrid1_CurrentCellChanged(sender, e)
         Calcola_Ingombro()
         PictureBox1.Refresh()
     End Sub
