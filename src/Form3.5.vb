@@ -234,7 +234,7 @@ Partial Public Class Form3
         ' open.
         If Numnp(1) > 2 Then
             Dim Stile As MsgBoxStyle = MsgBoxStyle.OkCancel Or MsgBoxStyle.DefaultButton2 Or _
-                                       MsgBoxStyle.Critical Or MsgBoxStyle.Question
+                                       MsgBoxStyle.Question
             Risposta = MsgBox("I dati impostati andranno a sostituire quelli attualmente presenti" & _
                                    Chr(13) & Chr(10) & "Continuare ?", Stile, "Conferma Dati")
             If Risposta = MsgBoxResult.Cancel Then
