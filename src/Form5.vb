@@ -524,6 +524,7 @@ Public Class Form5
 
         Dim PenPali As New Pen(Color.Blue, 3)
         Dim PenTir As New Pen(Color.Red, 2)
+        Dim FontQuote As New Font("Arial", 8, FontStyle.Regular)
 
         'Punto
         P0.X = (PictureBox1.Width / 2) - (PictureBox1.Width / 4)
@@ -552,7 +553,7 @@ Public Class Form5
             P4.X = P0.X + PictureBox1.Width / 10
             P4.Y = P3.Y
             e.Graphics.DrawLine(PenQuote, P3, P4)
-            e.Graphics.DrawString("Xv", New Font("Arial", 8, FontStyle.Regular), Brushes.Black, (P3.X + P4.X) / 2 - 6, P3.Y - 14)
+            e.Graphics.DrawString("Xv", FontQuote, Brushes.Black, (P3.X + P4.X) / 2 - 6, P3.Y - 14)
 
             P3.X = P1.X - PictureBox1.Width / 10
             P3.Y = P1.Y
@@ -565,7 +566,7 @@ Public Class Form5
             P4.X = P1.X - PictureBox1.Width / 10
             P4.Y = P3.Y
             e.Graphics.DrawLine(PenQuote, P3, P4)
-            e.Graphics.DrawString("Xm", New Font("Arial", 8, FontStyle.Regular), Brushes.Black, (P3.X + P4.X) / 2 - 6, P3.Y - 14)
+            e.Graphics.DrawString("Xm", FontQuote, Brushes.Black, (P3.X + P4.X) / 2 - 6, P3.Y - 14)
 
             PenQuote.EndCap = Drawing2D.LineCap.NoAnchor
             PenQuote.StartCap = Drawing2D.LineCap.NoAnchor
@@ -574,6 +575,7 @@ Public Class Form5
             P4.X = P0.X
             P4.Y = PictureBox1.Height
             e.Graphics.DrawLine(PenQuote, P3, P4)
+            PenQuote.Dispose()
         End If
 
         'Terreno
@@ -623,7 +625,7 @@ Public Class Form5
                 P4.X = P0.X + ((PictureBox1.Width / 10) + ((PictureBox1.Width / 160) * 3))
                 P4.Y = P3.Y
                 e.Graphics.DrawLine(PenQuoteTir, P3, P4)
-                e.Graphics.DrawString("Xt", New Font("Arial", 8, FontStyle.Regular), Brushes.Black, (P3.X + P4.X) / 2 - 6, P3.Y - 14)
+                e.Graphics.DrawString("Xt", FontQuote, Brushes.Black, (P3.X + P4.X) / 2 - 6, P3.Y - 14)
 
                 PenQuoteTir.EndCap = Drawing2D.LineCap.NoAnchor
                 PenQuoteTir.StartCap = Drawing2D.LineCap.NoAnchor
@@ -646,7 +648,7 @@ Public Class Form5
                 P4.X = P3.X
                 P4.Y = PictureBox1.Height / 2 + 5
                 e.Graphics.DrawLine(PenQuoteTir, P3, P4)
-                e.Graphics.DrawString("Yt", New Font("Arial", 8, FontStyle.Regular), Brushes.Black, P3.X - 18, (P3.Y + P4.Y) / 2 - 10)
+                e.Graphics.DrawString("Yt", FontQuote, Brushes.Black, P3.X - 18, (P3.Y + P4.Y) / 2 - 10)
 
                 PenQuoteTir.EndCap = Drawing2D.LineCap.NoAnchor
                 PenQuoteTir.StartCap = Drawing2D.LineCap.NoAnchor
@@ -655,6 +657,7 @@ Public Class Form5
                 P4.X = P0.X + ((PictureBox1.Width / 10) + ((PictureBox1.Width / 160) * 3) - 10)
                 P4.Y = P3.Y
                 e.Graphics.DrawLine(PenQuoteTir, P3, P4)
+                PenQuoteTir.Dispose()
             End If
         End If
 
@@ -704,6 +707,13 @@ Public Class Form5
         P1.X = P0.X
         P1.Y = PictureBox1.Height - PictureBox1.Height / 5
         e.Graphics.DrawLine(PenHoriz, P0, P1)
+
+        PenHoriz.Dispose()
+        PenTer.Dispose()
+        PenRipa.Dispose()
+        PenPali.Dispose()
+        PenTir.Dispose()
+        FontQuote.Dispose()
 
     End Sub
 
