@@ -1060,7 +1060,7 @@ Public Class Form_CA
         If N_Sezioni_Post > 0 Then
             'SOTTO VELETTA POSTERIORE
 
-            For i = 1 To N_Sezioni_Post
+            For i = 0 To N_Sezioni_Post
                 Mu_Max = MOM_Post_Max(i)
                 Mu_min = System.Math.Abs(MOM_Post_Min(i))
                 If Mu_Max >= Mu_min Then
@@ -1313,6 +1313,8 @@ Public Class Form_CA
             If Len(riga) < 12 Then riga = StrDup(12 - Len(riga), " ") & riga
             Mid(riga, Len(riga) - 2, 1) = "."
             scar = scar & riga
+            Mu_Max = MOM_Elev_Max(i)
+            Mu_min = System.Math.Abs(MOM_Elev_Min(i))
             If Mu_Max >= Mu_min Then
                 riga = Format(MOM_Elev_Max(i), " #######0.00")
                 If Len(riga) < 12 Then riga = StrDup(12 - Len(riga), " ") & riga
