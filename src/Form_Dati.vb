@@ -21,10 +21,10 @@ Partial Public Class Form_Dati
     End Sub
 
     Private Sub Form_Output_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
-        ' Sizes come from the active window's outer size, so the fixed margins of 32 and 74 pixels
+        ' Sizes come from this window's outer size, so the fixed margins of 32 and 74 pixels
         ' keep the box inside the frame.
-        TextBox1.Width = Form.ActiveForm.Width - 32
-        TextBox1.Height = Form.ActiveForm.Height - 74
+        TextBox1.Width = Me.Width - 32
+        TextBox1.Height = Me.Height - 74
     End Sub
 
     Private Sub Form_Output_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
