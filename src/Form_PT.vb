@@ -135,7 +135,7 @@ Public Class Form_PT
         If RB7.Checked = True Then Coeff_X = Correl_Pali(7, 1)
         ' RB8 takes the value typed in TB_X, so TB_X must already hold the current Coeff_X.
         If RB8.Checked = True Then
-            Coeff_X = Val(TB_X.Text)
+            If Val(TB_X.Text) <> 0 Then Coeff_X = Val(TB_X.Text)
             TB_X.Enabled = True
         End If
 
@@ -203,7 +203,7 @@ Public Class Form_PT
             e.Handled = True
 
             ' Enter also reformats the typed coefficient, so "1.6" becomes "1.60".
-            Coeff_X = Val(TB_X.Text)
+            If Val(TB_X.Text) <> 0 Then Coeff_X = Val(TB_X.Text)
 
             TB_X.Text = Format(Coeff_X, "0.00") : Mid(TB_X.Text, Len(TB_X.Text) - 2, 1) = "."
 
@@ -386,6 +386,7 @@ Public Class Form_PT
     ''' </summary>
     Private Sub TB_X_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_X.TextChanged
 
+        If Val(TB_X.Text) = 0 Then Exit Sub
         Coeff_X = Val(TB_X.Text)
 
         'Aggiorna Labels 
