@@ -74,7 +74,8 @@ Public Class Form_TIR
         If RB5.Checked = True Then Coeff_XT = Correl_Tiranti(5, 1)
         If RB6.Checked = True Then
             ' Only the custom option reads the text box; the presets overwrite it.
-            Coeff_XT = Val(TB_X.Text) : TB_X.Enabled = True
+            If Val(TB_X.Text) <> 0 Then Coeff_XT = Val(TB_X.Text)
+            TB_X.Enabled = True
         End If
         TB_X.Text = Format(Coeff_XT, "0.00") : With TB_X : Mid(.Text, Len(TB_X.Text) - 2, 1) = "." : End With
 
@@ -128,7 +129,7 @@ Public Class Form_TIR
 
         If e.KeyChar = ChrW(13) Then
             e.Handled = True
-            Coeff_XT = Val(TB_X.Text)
+            If Val(TB_X.Text) <> 0 Then Coeff_XT = Val(TB_X.Text)
             TB_X.Text = Format(Coeff_XT, "0.00") : With TB_X : Mid(.Text, Len(TB_X.Text) - 2, 1) = "." : End With
             Aggiorna_Rk()
         End If
@@ -169,6 +170,7 @@ Public Class Form_TIR
 
     Private Sub TB_X_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_X.TextChanged
 
+        If Val(TB_X.Text) = 0 Then Exit Sub
         Coeff_XT = Val(TB_X.Text)
         ' Only L1 is updated, so the text being typed is not reformatted.
         L1.Text = Format(Rcal_Tirante / Coeff_XT, "####0.00") : With L1 : Mid(.Text, Len(L1.Text) - 2, 1) = "." : End With
