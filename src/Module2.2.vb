@@ -397,6 +397,7 @@ Partial Module Module2
         Else
             FileClose(5)
             FileOpen(1, File_SIS_ini, OpenMode.Input)
+            Try
 
             ' The reads below must follow the file layout exactly: a description line, the soil
             ' count and names, two description lines, the beta cases, one description line, the
@@ -438,7 +439,9 @@ Partial Module Module2
             Input(1, BETA_NTC18)
             Input(1, Incr_Coeff_Betam_NTC18)
 
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
         End If
     End Sub
 
@@ -456,6 +459,7 @@ Partial Module Module2
         Else
             FileClose(5)
             FileOpen(1, File_CB_ini, OpenMode.Input)
+            Try
 
             ' ReDim without Preserve empties both arrays on every non-empty read, and
             ' Comb_Description is not filled here.
@@ -467,7 +471,9 @@ Partial Module Module2
                 NC_Descrizioni(i) = LineInput(1)
             Next
 
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
         End If
 
     End Sub
