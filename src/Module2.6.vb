@@ -11,6 +11,7 @@ Partial Module Module2
         Versione_Dati_Input = "0.00"
 
         FileOpen(1, FILENAME, OpenMode.Input)
+        Try
 
 
         Dim StrAppoggio As String
@@ -349,6 +350,11 @@ Salta_Lettura_Titolo1:
         End If
 
         FileClose(1)
+
+        Catch
+            FileClose(1)
+            Throw
+        End Try
 
     End Sub
 
