@@ -27,6 +27,7 @@ Module Module2
             'Legge file inizializzazione e sovrascrive quello creato dal Begin_Calcolo
             '*************************************************************************
             FileOpen(1, File_ini, OpenMode.Input)
+            Try
             A = LineInput(1)
             ' Only the last character is read, so these settings hold one digit each; a value of
             ' 10 would read as 0.
@@ -214,7 +215,9 @@ Module Module2
             ' This must follow the reading of Normativa and of every coefficient above, because it
             ' applies the values just loaded.
             Imposta_Coeff_Parziali_di_Norma()
+            Finally
             FileClose(1)
+            End Try
 
         End If
 
