@@ -69,7 +69,7 @@ Partial Module Module3
                 SV_Stat_Py(NC, k) = SV_Stat_Py(NC, k) + 1 / 6 * (SigmaVR_Stat_ris1(NC, k) - SigmaVR_Stat_ris2(NC, k)) * (y2 - y1) ^ 2
                 ' Dividing by FT gives the offset from y1. Example: s1 = 20, s2 = 10 and h = 3
                 ' give FT = 45 and moment = 45 + 15 = 60, so the offset is 1.333.
-                SV_Stat_Py(NC, k) = SV_Stat_Py(NC, k) / SV_Stat_FT(NC, k)
+                If SV_Stat_FT(NC, k) <> 0 Then SV_Stat_Py(NC, k) = SV_Stat_Py(NC, k) / SV_Stat_FT(NC, k) Else SV_Stat_Py(NC, k) = (y2 - y1) / 2
                 SV_Stat_Py(NC, k) = y1 + SV_Stat_Py(NC, k)
 
                 SV_Stat_Px(NC, k) = x1 + (SV_Stat_Py(NC, k) - y1) / (y2 - y1) * (x2 - x1)
@@ -131,7 +131,7 @@ Partial Module Module3
 
                 SV_Sism_Py(NC, k) = 0.5 * SigmaVR_Sism_ris2(NC, k) * (y2 - y1) ^ 2
                 SV_Sism_Py(NC, k) = SV_Sism_Py(NC, k) + 1 / 6 * (SigmaVR_Sism_ris1(NC, k) - SigmaVR_Sism_ris2(NC, k)) * (y2 - y1) ^ 2
-                SV_Sism_Py(NC, k) = SV_Sism_Py(NC, k) / SV_Sism_FT(NC, k)
+                If SV_Sism_FT(NC, k) <> 0 Then SV_Sism_Py(NC, k) = SV_Sism_Py(NC, k) / SV_Sism_FT(NC, k) Else SV_Sism_Py(NC, k) = (y2 - y1) / 2
                 SV_Sism_Py(NC, k) = y1 + SV_Sism_Py(NC, k)
                 SV_Sism_Px(NC, k) = x1 + (SV_Sism_Py(NC, k) - y1) / (y2 - y1) * (x2 - x1)
                 SV_Sism_FX(NC, k) = SV_Sism_FT(NC, k) * System.Math.Cos(Alpha1)
@@ -299,7 +299,7 @@ Partial Module Module3
 
                 RIB_SV_Sism_Py(NC, k) = 0.5 * RIB_SigmaVR_Sism_ris2(NC, k) * (y2 - y1) ^ 2
                 RIB_SV_Sism_Py(NC, k) = RIB_SV_Sism_Py(NC, k) + 1 / 6 * (RIB_SigmaVR_Sism_ris1(NC, k) - RIB_SigmaVR_Sism_ris2(NC, k)) * (y2 - y1) ^ 2
-                RIB_SV_Sism_Py(NC, k) = RIB_SV_Sism_Py(NC, k) / RIB_SV_Sism_FT(NC, k)
+                If RIB_SV_Sism_FT(NC, k) <> 0 Then RIB_SV_Sism_Py(NC, k) = RIB_SV_Sism_Py(NC, k) / RIB_SV_Sism_FT(NC, k) Else RIB_SV_Sism_Py(NC, k) = (y2 - y1) / 2
                 RIB_SV_Sism_Py(NC, k) = y1 + RIB_SV_Sism_Py(NC, k)
                 RIB_SV_Sism_Px(NC, k) = x1 + (RIB_SV_Sism_Py(NC, k) - y1) / (y2 - y1) * (x2 - x1)
                 RIB_SV_Sism_FX(NC, k) = RIB_SV_Sism_FT(NC, k) * System.Math.Cos(Alpha1)
