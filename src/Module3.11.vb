@@ -256,8 +256,8 @@ Salta_Spinte_Lato_Valle_Diafr:
         'Calcoli valle
         'condizioni: 2 neg, 2 di segno opposto, altri casi
         '2 neg
-        If SigmaV_Stat_ris1(NC, k) < 0 And SigmaV_Stat_ris2(NC, k) < 0 Then
-            ' With both ends negative there is no thrust: the stresses are zeroed and the zero
+        If SigmaV_Stat_ris1(NC, k) <= 0 And SigmaV_Stat_ris2(NC, k) <= 0 Then
+            ' With neither end positive there is no thrust: the stresses are zeroed and the zero
             ' force is placed at the segment midpoint.
             SigmaV_Stat_ris1(NC, k) = 0.0# : SigmaV_Stat_ris2(NC, k) = 0.0#
             SV_Stat_FT(NC, k) = 0.0# : SV_Stat_Py(NC, k) = (y1 + y2) / 2 : SV_Stat_Px(NC, k) = (x1 + x2) / 2
@@ -283,6 +283,18 @@ Salta_Spinte_Lato_Valle_Diafr:
             SV_Stat_Py(NC, k) = y1 + (y_SigmaV_0(NC, k) - y1) / 3
             ' Px is interpolated along the segment line, so the point of application stays on the
             ' wall face from (x1, y1) to (x2, y2).
+            SV_Stat_Px(NC, k) = x1 + (SV_Stat_Py(NC, k) - y1) / (y2 - y1) * (x2 - x1)
+            SV_Stat_FX(NC, k) = SV_Stat_FT(NC, k) * Math.Cos(Alpha1)
+            SV_Stat_FY(NC, k) = SV_Stat_FT(NC, k) * Math.Sin(Alpha1)
+        ElseIf SigmaV_Stat_ris1(NC, k) < 0 And SigmaV_Stat_ris2(NC, k) > 0 Then
+            ' Negative at y1 and positive at y2: only the triangle from the zero to y2 counts.
+            y_SigmaV_0(NC, k) = SigmaV_Stat_ris1(NC, k) / (SigmaV_Stat_ris1(NC, k) - SigmaV_Stat_ris2(NC, k))
+            y_SigmaV_0(NC, k) = y_SigmaV_0(NC, k) * (y2 - y1) + y1
+            y_SigmaVR_0(NC, k) = y_SigmaV_0(NC, k)
+            SigmaV_Stat_ris1(NC, k) = 0.0#
+            SV_Stat_FT(NC, k) = 0.5 * SigmaV_Stat_ris2(NC, k) * (y2 - y_SigmaV_0(NC, k))
+            ' The triangle's peak is at y2, so its centroid sits a third of its length from y2.
+            SV_Stat_Py(NC, k) = y2 - (y2 - y_SigmaV_0(NC, k)) / 3
             SV_Stat_Px(NC, k) = x1 + (SV_Stat_Py(NC, k) - y1) / (y2 - y1) * (x2 - x1)
             SV_Stat_FX(NC, k) = SV_Stat_FT(NC, k) * Math.Cos(Alpha1)
             SV_Stat_FY(NC, k) = SV_Stat_FT(NC, k) * Math.Sin(Alpha1)
