@@ -98,6 +98,7 @@ Partial Module Module3
         Dim phi_fond, c_fond As Single
         Dim MR_2 As Single
         Dim g_eff_cu As Single
+        Dim g_eff_base As Single
 
 
         Select Case Caso_Combinazioni
@@ -115,6 +116,7 @@ Partial Module Module3
                 Else
                     g_eff_cu = Gamma_Base - Gw
                 End If
+                g_eff_base = g_eff_cu
 
 
                 For i_comb = 1 To Num
@@ -127,7 +129,7 @@ Partial Module Module3
                         ' 0.4619, so atan gives about 24.8°.
                         phi_fond = Math.Atan(Math.Tan(Phi_Base * Math.PI / 180) / M1_1)
                         c_fond = Coe_Base / M1_2
-                        g_eff_cu = g_eff_cu / M1_4
+                        g_eff_cu = g_eff_base / M1_4
                         If Approccio_Calcolo = 1 Then
                             GammaR_Sciv(i_comb) = R1_Sciv
                             GammaR_Rib(i_comb) = R1_Rib
@@ -151,7 +153,7 @@ Partial Module Module3
 
                         phi_fond = Math.Atan(Math.Tan(Phi_Base * Math.PI / 180) / M2_1)
                         c_fond = Coe_Base / M2_2
-                        g_eff_cu = g_eff_cu / M2_4
+                        g_eff_cu = g_eff_base / M2_4
                         GammaR_Sciv(i_comb) = R2_Sciv
                         GammaR_Rib(i_comb) = R2_Rib
                         GammaR_Cap(i_comb) = R2_CapP
@@ -586,6 +588,7 @@ Partial Module Module3
                 Else
                     g_eff_cu = Gamma_Base - Gw
                 End If
+                g_eff_base = g_eff_cu
 
                 For i_comb = 1 To Num
 
@@ -593,7 +596,7 @@ Partial Module Module3
 
                         phi_fond = Math.Atan(Math.Tan(Phi_Base * Math.PI / 180) / M1_1)
                         c_fond = Coe_Base / M1_2
-                        g_eff_cu = g_eff_cu / M1_4
+                        g_eff_cu = g_eff_base / M1_4
 
                         If Approccio_Calcolo = 1 Then
                             GammaR_Sciv(i_comb) = R1_Sciv
@@ -618,7 +621,7 @@ Partial Module Module3
 
                         phi_fond = Math.Atan(Math.Tan(Phi_Base * Math.PI / 180) / M2_1)
                         c_fond = Coe_Base / M2_2
-                        g_eff_cu = g_eff_cu / M2_4
+                        g_eff_cu = g_eff_base / M2_4
 
                         GammaR_Sciv(i_comb) = R2_Sciv
                         GammaR_Rib(i_comb) = R2_Rib
