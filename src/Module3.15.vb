@@ -32,7 +32,7 @@ Partial Module Module3
         ' The odd exponent (M_Incl + 1 = 3) keeps the sign of a negative base, so a horizontal
         ' load above the denominator would give a negative factor.
         If Incl_carico_g < 0 Then Incl_carico_g = 0
-        Incl_carico_q = System.Math.Pow(1 - (Carico_H / (Carico_V + (Base_Calcolo * 1.0 * Coe_B / System.Math.Tan(Phi_B)))), M_Incl)
+        Incl_carico_q = System.Math.Pow(System.Math.Max(0.0, 1 - (Carico_H / (Carico_V + (Base_Calcolo * 1.0 * Coe_B / System.Math.Tan(Phi_B))))), M_Incl)
         If Incl_carico_q < 0 Then Incl_carico_q = 0
         Incl_carico_c = Incl_carico_q - ((1 - Incl_carico_q) / (N1c * System.Math.Tan(Phi_B)))
         If Incl_carico_c < 0 Then Incl_carico_c = 0
