@@ -27,7 +27,7 @@ Partial Module Module3
         Dim Nmat As Integer
         Dim Npuntiperlati() As Integer
         Dim wX(,) As Single, wY(,) As Single
-        Dim Gamma_Mat_Passivo() As Integer, Tipo_Mat_Passivo() As String
+        Dim Gamma_Mat_Passivo() As Single, Tipo_Mat_Passivo() As String
         Dim Num_Strati_Temp As Integer
         Dim H_Strato_Temp() As Single, Gamma_Strato_Temp() As Single, Coe_Strato_Temp() As Single, _
             Phi_Strato_Temp() As Single, Alpha_Strato_Temp() As Single
@@ -138,7 +138,7 @@ Partial Module Module3
             End If
         Next k
 
-        Gamma_Mat_Passivo(1) = CInt(Gamma_Mat(1))
+        Gamma_Mat_Passivo(1) = CSng(Gamma_Mat(1))
         Tipo_Mat_Passivo(1) = Tipo_Mat(1)
         If Nummat > 1 Then
             For i = 2 To Nummat
@@ -160,7 +160,7 @@ Partial Module Module3
                         wX(Nmat, k) = X(i, k)
                         wY(Nmat, k) = Y(i, k)
                     Next k
-                    Gamma_Mat_Passivo(Nmat) = CInt(Gamma_Mat(i))
+                    Gamma_Mat_Passivo(Nmat) = CSng(Gamma_Mat(i))
                     Tipo_Mat_Passivo(Nmat) = Tipo_Mat(i)
                 End If
             Next i
