@@ -754,7 +754,7 @@ Partial Module Module3
                         If Tipo_Sovra = Tipo_Forza(1) And Sovra < 0 Then FiT = Csi2_Sovra
                         If Tipo_Sovra = Tipo_Forza(2) And Sovra < 0 Then FiT = Csi2_Sovra
                         If Tipo_Sovra = Tipo_Forza(3) And Sovra < 0 Then FiT = Csi2_Sovra
-                        If Tipo_Sovra = Tipo_Forza(4) And Sovra > 0 Then FiT = Csi2_Sovra
+                        If Tipo_Sovra = Tipo_Forza(4) And Sovra < 0 Then FiT = Csi2_Sovra
                         If Tipo_Sovra = Tipo_Forza(1) And Sovra > 0 Then FiT = Csi2_Sovra
                         If Tipo_Sovra = Tipo_Forza(2) And Sovra > 0 Then FiT = Csi2_Sovra
                         If Tipo_Sovra = Tipo_Forza(3) And Sovra > 0 Then FiT = 0
