@@ -34,7 +34,7 @@ Partial Module Module3
 
         Cambia_Tratto = False
         flg_passato = False
-        For im = 1 To Numnp(1) - 1
+        For im = 1 To Numnp(1)
 
             ' Once the outline has crossed back over the section, this closes the region with the
             ' vertical segment along the section from Y2 to Y1, then stops, ignoring later points.
@@ -45,6 +45,7 @@ Partial Module Module3
                 yf = Y1_Sez_Post(k)
                 flg_passato = True
             Else
+                If im = Numnp(1) Then GoTo ENDDO
                 iv = im + 1
                 xi = X(1, im)
                 yi = Y(1, im)
@@ -52,7 +53,7 @@ Partial Module Module3
                 yf = Y(1, iv)
                 ' Segments wholly in front of the section are skipped; the tolerance lets an end
                 ' point just past it still count as in front.
-                If X(1, im) < xmin And X(1, iv) <= xmin + Tolleranza Then
+                If (X(1, im) < xmin And X(1, iv) <= xmin + Tolleranza) Or (X(1, im) <= xmin + Tolleranza And X(1, iv) < xmin) Then
                     GoTo ENDDO
                 ElseIf X(1, im) <= xmin + Tolleranza And X(1, iv) > xmin Then
                     xi = xmin
