@@ -272,7 +272,7 @@ PP20:
                                         TGL_Sez_Ant(0, ic) = TGL_Sez_Ant(0, ic) + N_mon
                                         NRM_Sez_Ant(0, ic) = NRM_Sez_Ant(0, ic) + T_Mon
                                         MOM_Sez_Ant(0, ic) = MOM_Sez_Ant(0, ic) + M_mon
-                                    ElseIf Emme < (Y1_Sez_Ant(0) - Tolleranza) And Emmec > (Y2_Sez_Ant(0) + Tolleranza) Then
+                                    ElseIf Emme <= (Y1_Sez_Ant(0) + Tolleranza) And Emmec >= (Y2_Sez_Ant(0) - Tolleranza) Then
                                         'Sollecitazione diagramma triangolare (comprende tutto il diagramma trapezio)
                                         SigmaT_Mon = SV_Est2 + (SV_Est1 - SV_Est2) / (Emmec - Emme) * (Emmec - Y2_Sez_Ant(0))
                                         SigmaT_Val = SV_Est2 + (SV_Est1 - SV_Est2) / (Emmec - Emme) * (Emmec - Y1_Sez_Ant(0))
@@ -684,7 +684,7 @@ PP18:
                             If Tipo_QValle = Tipo_Forza(1) And QValle < 0 Then Coeff = Csi2_QValle
                             If Tipo_QValle = Tipo_Forza(2) And QValle < 0 Then Coeff = Csi2_QValle
                             If Tipo_QValle = Tipo_Forza(3) And QValle < 0 Then Coeff = Csi2_QValle
-                            If Tipo_QValle = Tipo_Forza(4) And QValle > 0 Then Coeff = Csi2_QValle
+                            If Tipo_QValle = Tipo_Forza(4) And QValle < 0 Then Coeff = Csi2_QValle
                             If Tipo_QValle = Tipo_Forza(1) And QValle > 0 Then Coeff = Csi2_QValle
                             If Tipo_QValle = Tipo_Forza(2) And QValle > 0 Then Coeff = Csi2_QValle
                             If Tipo_QValle = Tipo_Forza(3) And QValle > 0 Then Coeff = 0
