@@ -377,16 +377,17 @@ Partial Module Module3
                 Do
                     ' A segment shorter than Tolleranza is dropped by shifting the later segments
                     ' down one slot, and the count shrinks by one.
-                    If Abs(y2_SegmA(nseg) - y1_SegmA(nseg)) <= Tolleranza Then
+                    If Nro_SegmA > 1 And Abs(y2_SegmA(nseg) - y1_SegmA(nseg)) <= Tolleranza Then
                         For ns = nseg + 1 To Nro_SegmA
                             y1_SegmA(ns - 1) = y1_SegmA(ns)
                             y2_SegmA(ns - 1) = y2_SegmA(ns)
                             N_terreno_SegmA(ns - 1) = N_terreno_SegmA(ns)
                         Next ns
                         Nro_SegmA = Nro_SegmA - 1
+                    Else
+                        nseg = nseg + 1
                     End If
-                    If nseg = Nro_SegmA Then Exit Do
-                    nseg = nseg + 1
+                    If nseg > Nro_SegmA Then Exit Do
                 Loop
             End If
             '
