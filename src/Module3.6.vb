@@ -220,9 +220,9 @@ Partial Module Module3
 
         Alpha1 = Alpha1 * Math.PI / 180
 
-        ' Both ends are in tension, so there is no thrust. The point is still set to the segment
+        ' Neither end is in compression, so there is no thrust. The point is still set to the segment
         ' midpoint so it remains defined.
-        If Sigma_Stat_ris1(NC, k) < 0 And Sigma_Stat_ris2(NC, k) < 0 Then
+        If Sigma_Stat_ris1(NC, k) <= 0 And Sigma_Stat_ris2(NC, k) <= 0 Then
             Sigma_Stat_ris1(NC, k) = 0
             Sigma_Stat_ris2(NC, k) = 0
             S_Stat_FT(NC, k) = 0
@@ -249,8 +249,22 @@ Partial Module Module3
             Exit Sub
         End If
 
-        ' Every other sign pattern, including a zero stress at either end, uses the full
-        ' trapezoid.
+        ' Compression only at Y2: the tension part is discarded and the diagram becomes a triangle
+        ' starting where the stress is zero.
+        If Sigma_Stat_ris1(NC, k) < 0 And Sigma_Stat_ris2(NC, k) > 0 Then
+            y_Sigma_0(NC, k) = Sigma_Stat_ris1(NC, k) / (Sigma_Stat_ris1(NC, k) - Sigma_Stat_ris2(NC, k))
+            y_Sigma_0(NC, k) = y_Sigma_0(NC, k) * (Y2 - Y1) + Y1
+            Sigma_Stat_ris1(NC, k) = 0
+            S_Stat_FT(NC, k) = 0.5 * Sigma_Stat_ris2(NC, k) * (Y2 - y_Sigma_0(NC, k))
+            S_Stat_Py(NC, k) = Y2 - (Y2 - y_Sigma_0(NC, k)) / 3
+            S_Stat_Px(NC, k) = X1 + (S_Stat_Py(NC, k) - Y1) / (Y2 - Y1) * (X2 - X1)
+            S_Stat_FX(NC, k) = S_Stat_FT(NC, k) * Math.Cos(Alpha1)
+            S_Stat_FY(NC, k) = S_Stat_FT(NC, k) * Math.Sin(Alpha1)
+            Exit Sub
+        End If
+
+        ' Every other sign pattern, including a zero stress at one end with compression at the
+        ' other, uses the full trapezoid.
         S_Stat_FT(NC, k) = 0.5 * (Sigma_Stat_ris1(NC, k) + Sigma_Stat_ris2(NC, k)) * (Y2 - Y1) 'area diagramma di spinta
 
         ' Moment about Y1: a rectangle of ris2 plus a triangle of (ris1 - ris2) with its centroid
