@@ -11,8 +11,8 @@ Partial Module Module3
         'Diagramma sollecitazioni
 
 
-        If Sigma_Sism_ris1(NC, k) < 0 And Sigma_Sism_ris2(NC, k) < 0 Then 'Modificato il 24/05/2002 vedere Cap.3 es. 16
-            ' With the whole diagram in tension there is no thrust, and the point is set at the
+        If Sigma_Sism_ris1(NC, k) <= 0 And Sigma_Sism_ris2(NC, k) <= 0 Then 'Modificato il 24/05/2002 vedere Cap.3 es. 16
+            ' With no compression anywhere on the diagram there is no thrust, and the point is set at the
             ' segment midpoint so it still holds coordinates.
             Sigma_Sism_ris1(NC, k) = 0
             Sigma_Sism_ris2(NC, k) = 0
@@ -41,6 +41,19 @@ Partial Module Module3
             ' stress.
             S_Sism_Py(NC, k) = y1 + (y_Sigma_0(NC, k) - y1) / 3
             ' Px is interpolated along the segment at height Py, so y2 must differ from y1.
+            S_Sism_Px(NC, k) = x1 + ((S_Sism_Py(NC, k) - y1) / (y2 - y1)) * (x2 - x1)
+
+            S_Sism_FX(NC, k) = S_Sism_FT(NC, k) * Math.Cos(Alpha1)
+            S_Sism_FY(NC, k) = S_Sism_FT(NC, k) * Math.Sin(Alpha1)
+
+        ElseIf Sigma_Sism_ris1(NC, k) < 0 And Sigma_Sism_ris2(NC, k) > 0 Then
+            y_Sigma_0(NC, k) = Sigma_Sism_ris1(NC, k) / (Sigma_Sism_ris1(NC, k) - Sigma_Sism_ris2(NC, k))
+            y_Sigma_0(NC, k) = y_Sigma_0(NC, k) * (y2 - y1) + y1
+
+            Sigma_Sism_ris1(NC, k) = 0
+
+            S_Sism_FT(NC, k) = 0.5 * Sigma_Sism_ris2(NC, k) * (y2 - y_Sigma_0(NC, k))
+            S_Sism_Py(NC, k) = y2 - (y2 - y_Sigma_0(NC, k)) / 3
             S_Sism_Px(NC, k) = x1 + ((S_Sism_Py(NC, k) - y1) / (y2 - y1)) * (x2 - x1)
 
             S_Sism_FX(NC, k) = S_Sism_FT(NC, k) * Math.Cos(Alpha1)
@@ -210,7 +223,7 @@ Partial Module Module3
         'Diagramma sollecitazioni
 
 
-        If RIB_Sigma_Sism_ris1(NC, k) < 0 And RIB_Sigma_Sism_ris2(NC, k) < 0 Then 'Modificato il 24/05/2002 vedere Cap.3 es. 16
+        If RIB_Sigma_Sism_ris1(NC, k) <= 0 And RIB_Sigma_Sism_ris2(NC, k) <= 0 Then 'Modificato il 24/05/2002 vedere Cap.3 es. 16
             RIB_Sigma_Sism_ris1(NC, k) = 0
             RIB_Sigma_Sism_ris2(NC, k) = 0
             RIB_S_Sism_FT(NC, k) = 0
@@ -230,6 +243,19 @@ Partial Module Module3
 
             RIB_S_Sism_FT(NC, k) = 0.5 * RIB_Sigma_Sism_ris1(NC, k) * (y_Sigma_0(NC, k) - y1)
             RIB_S_Sism_Py(NC, k) = y1 + (y_Sigma_0(NC, k) - y1) / 3
+            RIB_S_Sism_Px(NC, k) = x1 + ((RIB_S_Sism_Py(NC, k) - y1) / (y2 - y1)) * (x2 - x1)
+
+            RIB_S_Sism_FX(NC, k) = RIB_S_Sism_FT(NC, k) * Math.Cos(Alpha1)
+            RIB_S_Sism_FY(NC, k) = RIB_S_Sism_FT(NC, k) * Math.Sin(Alpha1)
+
+        ElseIf RIB_Sigma_Sism_ris1(NC, k) < 0 And RIB_Sigma_Sism_ris2(NC, k) > 0 Then
+            y_Sigma_0(NC, k) = RIB_Sigma_Sism_ris1(NC, k) / (RIB_Sigma_Sism_ris1(NC, k) - RIB_Sigma_Sism_ris2(NC, k))
+            y_Sigma_0(NC, k) = y_Sigma_0(NC, k) * (y2 - y1) + y1
+
+            RIB_Sigma_Sism_ris1(NC, k) = 0
+
+            RIB_S_Sism_FT(NC, k) = 0.5 * RIB_Sigma_Sism_ris2(NC, k) * (y2 - y_Sigma_0(NC, k))
+            RIB_S_Sism_Py(NC, k) = y2 - (y2 - y_Sigma_0(NC, k)) / 3
             RIB_S_Sism_Px(NC, k) = x1 + ((RIB_S_Sism_Py(NC, k) - y1) / (y2 - y1)) * (x2 - x1)
 
             RIB_S_Sism_FX(NC, k) = RIB_S_Sism_FT(NC, k) * Math.Cos(Alpha1)
