@@ -280,8 +280,8 @@ Partial Module Module3
             Exit For
           ElseIf Yint_0 = Yint_1 Then
             n_strato_pto(R, i1) = i2
-            If i1 > 1 And Yint_1 <= y_pto_R(R, i1 - 1) Then
-              n_strato_pto(R, i1) = n_strato_pto(R, i1 - 1) + 1
+            If i1 > 1 And Yint_1 <= y_pto_R(R, i1 - 1) And i2 < Numstrati Then
+              n_strato_pto(R, i1) = i2 + 1
             End If
             Exit For
           End If
