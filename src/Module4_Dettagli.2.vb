@@ -92,9 +92,9 @@ Partial Module Module4_Dettagli
                     STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_kp_M2()
                     STAMPA_RISULTATI = STAMPA_RISULTATI + vbCrLf
                 End If
-                ' This RIB kp table depends only on front soil and NTC18. Unlike the M1 and M2 kp
-                ' tables above, it does not check Considera_Resistenza_Passiva.
-                If Normativa = "NTC18" Then
+                ' This RIB kp table depends on front soil and NTC18 and, like the M1 and M2 kp
+                ' tables above, on Considera_Resistenza_Passiva.
+                If Normativa = "NTC18" And Considera_Resistenza_Passiva = True Then
                     STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_kp_M1_RIB()
                     STAMPA_RISULTATI = STAMPA_RISULTATI + vbCrLf
                 End If
@@ -539,10 +539,10 @@ Partial Module Module4_Dettagli
                         'nn
                     Else
                         STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_PRESSIONI_Combinazioni_h2o_NoIdro_VALLE(indice)
+                        ' Here the line break is added only for the combinations written.
+                        ' As in the other loops, skipped combinations produce no blank lines.
+                        STAMPA_RISULTATI = STAMPA_RISULTATI + vbCrLf
                     End If
-                    ' Here the line break is added for every index, including the skipped ones.
-                    ' Unlike the other loops, skipped combinations still produce blank lines.
-                    STAMPA_RISULTATI = STAMPA_RISULTATI + vbCrLf
                 Next indice
             End If
 
@@ -552,9 +552,9 @@ Partial Module Module4_Dettagli
                         'nn
                     Else
                         STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_PRESSIONI_Combinazioni_h2o_NoIdro_VALLE(indice)
+                        ' As in the NTC08 loop, skipped indices 2 and 3 add no line break.
+                        STAMPA_RISULTATI = STAMPA_RISULTATI + vbCrLf
                     End If
-                    ' As in the NTC08 loop, skipped indices 2 and 3 still add a line break.
-                    STAMPA_RISULTATI = STAMPA_RISULTATI + vbCrLf
                 Next indice
                 If Spinte_ko = 0 Then
                     For indice = 8 To 9
@@ -633,11 +633,10 @@ Partial Module Module4_Dettagli
         STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_Intestazione_Verifiche()
 
         ' The pile header is written when micropiles are present (cases 2 and 4). The anchor
-        ' verification header is written only in case 4. In case 3 the anchor rows follow the
-        ' plain verification rows with no header of their own.
+        ' verification header is written when anchors are present (cases 3 and 4).
         If Indice_Combo = 2 Then STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_Intestazione_Pali()
         If Indice_Combo = 4 Then STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_Intestazione_Pali()
-        If Indice_Combo = 4 Then STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_Intestazione_Verifiche_Tiranti()
+        If Indice_Combo = 3 Or Indice_Combo = 4 Then STAMPA_RISULTATI = STAMPA_RISULTATI + Scrivi_Intestazione_Verifiche_Tiranti()
 
         For indice = 1 To num_comb
             If Approccio_Calcolo = 2 And (indice = 2 Or indice = 6 Or indice = 7) Then
