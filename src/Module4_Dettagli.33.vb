@@ -1248,7 +1248,7 @@ Partial Module Module4_Dettagli
 
             ' d is the distance of Ned from the compressed edge, used in the triangular-pressure
             ' formula.
-            Dim Dist_Ned_from_B_med As Single = Largh_Base / 2 - Ecc_Capacita
+            Dim Dist_Ned_from_B_med As Single = Largh_Base / 2 - Math.Abs(Ecc_Capacita)
             Dim Momento_Ned As Single = Math.Abs(Ecc_Capacita) * RISULTANTE_V(NC)
 
             immissione_str = Format(Ecc_Capacita, "######0.00")
