@@ -304,7 +304,7 @@ Partial Module Module4_Dettagli
                 If Tipo_QValle = Tipo_Forza(1) And QValle < 0 Then COEF = Csi2_QValle
                 If Tipo_QValle = Tipo_Forza(2) And QValle < 0 Then COEF = Csi2_QValle
                 If Tipo_QValle = Tipo_Forza(3) And QValle < 0 Then COEF = Csi2_QValle
-                If Tipo_QValle = Tipo_Forza(4) And QValle > 0 Then COEF = Csi2_QValle
+                If Tipo_QValle = Tipo_Forza(4) And QValle < 0 Then COEF = Csi2_QValle
                 If Tipo_QValle = Tipo_Forza(1) And QValle > 0 Then COEF = Csi2_QValle
                 If Tipo_QValle = Tipo_Forza(2) And QValle > 0 Then COEF = Csi2_QValle
                 If Tipo_QValle = Tipo_Forza(3) And QValle > 0 Then COEF = 0
@@ -336,14 +336,14 @@ Partial Module Module4_Dettagli
             'Qval sovra sisma
             If NC > 3 Then
                 ' cambio il segno al valore del sovraccarico
-                If (NC = 4 Or NC = 6) And Sovra > 0 Then Area_Sez_Ant = -Area_Sez_Ant * k_sism_V
-                If (NC = 5 Or NC = 7) And Sovra > 0 Then Area_Sez_Ant = Area_Sez_Ant * k_sism_V
-                If (NC = 4 Or NC = 6) And Sovra < 0 Then Area_Sez_Ant = Area_Sez_Ant * k_sism_V
-                If (NC = 5 Or NC = 7) And Sovra < 0 Then Area_Sez_Ant = -Area_Sez_Ant * k_sism_V
-                If NC = 8 And Sovra > 0 Then Area_Sez_Ant = -Area_Sez_Ant * RIB_k_sism_V
-                If NC = 9 And Sovra > 0 Then Area_Sez_Ant = Area_Sez_Ant * RIB_k_sism_V
-                If NC = 8 And Sovra < 0 Then Area_Sez_Ant = Area_Sez_Ant * RIB_k_sism_V
-                If NC = 9 And Sovra < 0 Then Area_Sez_Ant = -Area_Sez_Ant * RIB_k_sism_V
+                If (NC = 4 Or NC = 6) And QValle > 0 Then Area_Sez_Ant = -Area_Sez_Ant * k_sism_V
+                If (NC = 5 Or NC = 7) And QValle > 0 Then Area_Sez_Ant = Area_Sez_Ant * k_sism_V
+                If (NC = 4 Or NC = 6) And QValle < 0 Then Area_Sez_Ant = Area_Sez_Ant * k_sism_V
+                If (NC = 5 Or NC = 7) And QValle < 0 Then Area_Sez_Ant = -Area_Sez_Ant * k_sism_V
+                If NC = 8 And QValle > 0 Then Area_Sez_Ant = -Area_Sez_Ant * RIB_k_sism_V
+                If NC = 9 And QValle > 0 Then Area_Sez_Ant = Area_Sez_Ant * RIB_k_sism_V
+                If NC = 8 And QValle < 0 Then Area_Sez_Ant = Area_Sez_Ant * RIB_k_sism_V
+                If NC = 9 And QValle < 0 Then Area_Sez_Ant = -Area_Sez_Ant * RIB_k_sism_V
 
                 CVP = " -sisma vertic. su Sovracc "
                 CPS = "                   "
@@ -445,7 +445,7 @@ dopo_sovraccarico:
                             TTOT = TTOT + FORZA1
                             MTOT = MTOT + MOM_ORARIO_z
 
-                        ElseIf y1loc < Y1_Sez_Ant(0) - Tolleranza And y2loc > Y2_Sez_Ant(0) + Tolleranza Then
+                        ElseIf y1loc <= Y1_Sez_Ant(0) + Tolleranza And y2loc >= Y2_Sez_Ant(0) - Tolleranza Then
                             ' Linear interpolation of the pressure ordinate, with HHa at y2loc and
                             ' HHb at y1loc. BBa is the value at the top of the span and BBb the
                             ' value at its bottom. With y1loc = 0, y2loc = 4, HHa = 0, HHb = 40
