@@ -82,7 +82,7 @@ Partial Module Module4_Dettagli
                     If Len(STR2) < 6 Then STR2 = StrDup(6 - Len(STR2), " ") & STR2
                     OUTPUT = OUTPUT & "  " & STR1 & " " & STR2
                 Else
-                    OUTPUT = OUTPUT & StrDup(10, " ")
+                    OUTPUT = OUTPUT & StrDup(15, " ")
                 End If
             Next
             OUTPUT = OUTPUT & vbCrLf
