@@ -815,7 +815,7 @@ Partial Module Module4_Dettagli
                 Desc4 = Desc4 & "========================================================================================================" & vbCrLf
                 Desc4 = Desc4 & "Coefficienti parziali di combinazione delle azioni:" & vbCrLf
                 Desc4 = Desc4 & "Spinta del terreno:  Gamma_G1 = " & Format(CSI2(1), "0.00") & " (" & Tipo_Forza(1) & " Fav. )" & vbCrLf
-                Desc4 = Desc4 & "Spinta del sovracc.: Gamma_Q  = " & Format(Gamma_QValle, "0.00") & " (" & Tipo_Sovra & S & ")" & vbCrLf
+                Desc4 = Desc4 & "Spinta del sovracc.: Gamma_Q  = " & Format(Gamma_QValle, "0.00") & " (" & Tipo_QValle & S & ")" & vbCrLf
                 Desc4 = Desc4 & "--------------------------------------------------------------------------------------------------------" & vbCrLf
                 Desc4 = Desc4 & "Tratto     z      Sig_T  Gamma_G1  Sig_Td       Sig_Q  Gamma_Q  Sig_Qd    DS_T      DS_Q       Sig_eff  " & vbCrLf
                 If Units = 3 Then Desc4 = Desc4 & "  n.      [m]     [kPa]     [-]     [kPa]       [kPa]    [-]     [kPa]    [kPa]     [kPa]       [kPa]   " & vbCrLf
