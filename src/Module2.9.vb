@@ -197,6 +197,7 @@ Partial Module Module2
         Else
             FileClose(5)
             FileOpen(1, File_PT_ini, OpenMode.Input)
+            Try
 
             ReDim Tipologie_Pali(3)
             ReDim R_Pali(3, 3, 3)
@@ -249,7 +250,9 @@ Partial Module Module2
                 Correl_Tiranti(i, 2) = ricerca
             Next
 
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
         End If
 
     End Sub
