@@ -984,7 +984,8 @@ Partial Module Module4_Dettagli
 
             ' The horizontal action is taken net of the mobilised passive resistance. With c = 0,
             ' H = 60 and V = 150, the base is 0.6, so ig = 0.216 and iq = 0.36. The clamp applies
-            ' after the power.
+            ' after the odd power of ig, and before the even power of iq, which would turn a
+            ' negative base positive.
             ig = (1 - Math.Abs(RISULTANTE_H(NC) - H_RP_USED(NC)) / (RISULTANTE_V(NC) + Largh_Rib_to_Base * 1 * att_terreno_ic / Math.Tan(Terreno_Fond_att_calcolo))) ^ (Nu1 + 1)
             If ig < 0 Then ig = 0
 
@@ -994,7 +995,7 @@ Partial Module Module4_Dettagli
             testo_calcolo += " coeff.inclin.carico   ig=[1-Hed/(Ned+Beff*c*cotø)]^3 " & immissione_str
             testo_calcolo += vbCrLf
 
-            iq = (1 - Math.Abs(RISULTANTE_H(NC) - H_RP_USED(NC)) / (RISULTANTE_V(NC) + Largh_Rib_to_Base * 1 * att_terreno_ic / Math.Tan(Terreno_Fond_att_calcolo))) ^ (Nu1)
+            iq = Math.Max(0, 1 - Math.Abs(RISULTANTE_H(NC) - H_RP_USED(NC)) / (RISULTANTE_V(NC) + Largh_Rib_to_Base * 1 * att_terreno_ic / Math.Tan(Terreno_Fond_att_calcolo))) ^ (Nu1)
             If iq < 0 Then iq = 0
 
             immissione_str = Format(iq, "######0.00")
