@@ -64,6 +64,29 @@ Public Class CalcoloTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Front soil at its limits: passive resistance counted with a share f_Rp of 0, and a second
+    ''' front layer left 0 thick. Both solve to finite factors in every combination.
+    ''' </summary>
+    <Fact>
+    Public Sub Terreno_anteriore_al_limite_da_fattori_finiti()
+        Dim passiva = Progetto.ToList()
+        passiva(80) = "True"
+        passiva(81) = "0.000"
+        Dim strato_nullo = Progetto.ToList()
+        strato_nullo(77) = " 2 "
+        strato_nullo.Insert(79, "     0.00     18.00     0.00     30.00     0.00")
+        For Each righe In {passiva, strato_nullo}
+            Apri_E_Calcola(righe.ToArray())
+            Esegui(Sub()
+                       Assert.Equal(1, Calcolato)
+                       For n = 1 To 9
+                           Assert.False(Single.IsNaN(Fatt_sic_Sciv(n)) Or Single.IsNaN(Fatt_sic_Rib(n)) Or Single.IsNaN(Fatt_sic_Cap(n)), "combinazione " & n)
+                       Next
+                   End Sub)
+        Next
+    End Sub
+
     <Fact>
     Public Sub Dettagli_di_ogni_casella_e_sintesi_della_combinazione()
         Dim f = Apri_E_Calcola()

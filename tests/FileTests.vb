@@ -36,6 +36,8 @@ Public Class FileTests
     Public Sub Apri_legge_il_progetto_scelto_pronto_da_calcolare()
         Dim f = Principale()
         Esegui(Sub()
+                   ' A project cut short stops its reading; the next one still opens.
+                   Assert.ThrowsAny(Of Exception)(Sub() Apri(f, "tronco.inp", Progetto.Take(20).ToArray()))
                    Apri(f, "apri.inp")
                    Assert.Empty(Messaggi)
                    Assert.Equal(Path.Combine(Cartella, "apri.inp"), NomeFileInput)

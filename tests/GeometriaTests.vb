@@ -164,6 +164,10 @@ Public Class GeometriaTests
                    d.DataGrid1.CurrentCell = New DataGridCell(6, 0)
                    Assert.Equal(6, d.DataGrid1.CurrentRowIndex)
                    Assert.Equal(0.5F, X(1, 6))
+                   ' Applica takes the value of the current cell without leaving it.
+                   t.Rows(6)("X") = "0.60"
+                   d.ButtonApplica.PerformClick()
+                   Assert.Equal(0.6F, X(1, 7))
 
                    d.ButtonAdd.PerformClick()
                    Application.DoEvents()

@@ -101,6 +101,26 @@ Public Class MntTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' With ko and passive resistance counted, the front soil (0.8 m, dry, on the 0.6 m toe) pushes
+    ''' on the toe's end section.
+    ''' </summary>
+    <Fact>
+    Public Sub Passiva_a_riposo_entra_nella_sezione_della_punta()
+        Dim f = Principale()
+        Dim righe = Progetto.ToArray()
+        righe(5) = " 3             1             2 "
+        righe(72) = "-50.00"
+        righe(80) = "True"
+        Apri_E_Calcola(righe)
+        Esegui(Sub()
+                   Calcola_Comunque_No_Sisma = True
+                   f.CB_MNT.Checked = True
+                   Assert.True(NRM_Sez_Ant(0, 1) > 0)
+                   f.CB_MNT.Checked = False
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub Invil_calcola_gli_inviluppi_delle_combinazioni()
         Dim f = Apri_Calcola_MNT()
