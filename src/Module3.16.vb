@@ -138,7 +138,7 @@ Partial Module Module3
             End If
         Next k
 
-        Gamma_Mat_Passivo(1) = CSng(Gamma_Mat(1))
+        Gamma_Mat_Passivo(1) = Gamma_Mat(1)
         Tipo_Mat_Passivo(1) = Tipo_Mat(1)
         If Nummat > 1 Then
             For i = 2 To Nummat
@@ -160,7 +160,7 @@ Partial Module Module3
                         wX(Nmat, k) = X(i, k)
                         wY(Nmat, k) = Y(i, k)
                     Next k
-                    Gamma_Mat_Passivo(Nmat) = CSng(Gamma_Mat(i))
+                    Gamma_Mat_Passivo(Nmat) = Gamma_Mat(i)
                     Tipo_Mat_Passivo(Nmat) = Tipo_Mat(i)
                 End If
             Next i
