@@ -1,7 +1,7 @@
 Public Class Form_TIR
     Inherits System.Windows.Forms.Form
 
-    Private Sub Form_PT_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Form_TIR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim t As String = ""
         Select Case Units
