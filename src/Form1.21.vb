@@ -372,13 +372,14 @@ Partial Public Class Form1 : Inherits System.Windows.Forms.Form
         Else
             W1 = RIB_Sig_W1_Stat : W2 = RIB_Sig_W2_Stat : WT = RIB_SW_Tot : WFX = RIB_SW_FX : WFY = RIB_SW_FY : WPX = RIB_SW_Px : WPY = RIB_SW_Py
         End If
-        Calcola_Spinta_MAX() : Calcola_Spinta_MAX_VALLE()
-        Calcola_Pressione_MAX() : Calcola_Pressione_MAX_VALLE()
+        ' The front arrays hold this project's values only when passive resistance is counted.
+        Dim valle As Boolean = Considera_Terreno_Anteriore And Considera_Resistenza_Passiva And Numstrati_Ant > 0 And SV1 IsNot Nothing
+        Calcola_Spinta_MAX() : If valle Then Calcola_Spinta_MAX_VALLE() Else SpintaMAX_VALLE = 0
+        Calcola_Pressione_MAX() : If valle Then Calcola_Pressione_MAX_VALLE() Else PressioneMAX_VALLE = 0
         Dim sS As Single = SpintaMAX : If SpintaMAX_VALLE > sS Then sS = SpintaMAX_VALLE
         Dim sP As Single = PressioneMAX : If PressioneMAX_VALLE > sP Then sP = PressioneMAX_VALLE
         If sS > 0 Then sS = 60 / sS
         If sP > 0 Then sP = 60 / sP
-        Dim valle As Boolean = Considera_Terreno_Anteriore And Numstrati_Ant > 0 And SV1 IsNot Nothing
         Dim pol(3) As PointF
 
         '-->PRESSIONI: a destra della parete di monte, a sinistra di quella di valle

@@ -25,6 +25,13 @@ Public Class SchedaTests
 
     <Fact>
     Public Sub Anteprima_scheda_ha_le_verifiche_della_combinazione_e_riparte_da_pagina_1()
+        ' A project solved before, with ko and passive resistance on one front segment, leaves its
+        ' front arrays behind; the sheet draws the front of the sample from its own.
+        Dim prima = Progetto.ToArray()
+        prima(5) = " 3             1             2 "
+        prima(72) = "-50.00"
+        prima(80) = "True"
+        Apri_E_Calcola(prima)
         Dim f = Apri_E_Calcola()
         Esegui(Sub()
                    Assert.Equal(1, Calcolato)
