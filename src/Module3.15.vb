@@ -33,7 +33,6 @@ Partial Module Module3
         ' load above the denominator would give a negative factor.
         If Incl_carico_g < 0 Then Incl_carico_g = 0
         Incl_carico_q = System.Math.Pow(System.Math.Max(0.0, 1 - (Carico_H / (Carico_V + (Base_Calcolo * 1.0 * Coe_B / System.Math.Tan(Phi_B))))), M_Incl)
-        If Incl_carico_q < 0 Then Incl_carico_q = 0
         Incl_carico_c = Incl_carico_q - ((1 - Incl_carico_q) / (N1c * System.Math.Tan(Phi_B)))
         If Incl_carico_c < 0 Then Incl_carico_c = 0
         Rem Fattori connessi alla presenza della falda - Nenglitura

@@ -996,7 +996,6 @@ Partial Module Module4_Dettagli
             testo_calcolo += vbCrLf
 
             iq = Math.Max(0, 1 - Math.Abs(RISULTANTE_H(NC) - H_RP_USED(NC)) / (RISULTANTE_V(NC) + Largh_Rib_to_Base * 1 * att_terreno_ic / Math.Tan(Terreno_Fond_att_calcolo))) ^ (Nu1)
-            If iq < 0 Then iq = 0
 
             immissione_str = Format(iq, "######0.00")
             If Len(immissione_str) < 10 Then immissione_str = StrDup(10 - Len(immissione_str), " ") & immissione_str
