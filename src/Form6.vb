@@ -618,12 +618,16 @@ Public Class Form6
     ''' <summary>
     ''' Removes the grid's current row. Num_FX is decremented directly, then the cell-change
     ''' handler recounts it and refills the arrays from the table, so the rows after the removed
-    ''' one move up at once.
+    ''' one move up at once. Nothing happens when the cursor is on the grid's new-row line (index
+    ''' Num_FX), which has no row in the table.
     ''' </summary>
     Private Sub MenuX2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuX2.Click
         Dim Riga_Corrente As Integer
 
         Riga_Corrente = DataGridX.CurrentRowIndex()
+        If Riga_Corrente = Num_FX Then
+            Exit Sub
+        End If
         DTFx.Rows(Riga_Corrente).Delete()
         Num_FX = Num_FX - 1
         DataGridX_CurrentCellChanged(sender, e)
@@ -637,6 +641,9 @@ Public Class Form6
         Dim Riga_Corrente As Integer
 
         Riga_Corrente = DataGridY.CurrentRowIndex()
+        If Riga_Corrente = Num_FY Then
+            Exit Sub
+        End If
         DTFy.Rows(Riga_Corrente).Delete()
         Num_FY = Num_FY - 1
         DataGridY_CurrentCellChanged(sender, e)
@@ -650,6 +657,9 @@ Public Class Form6
         Dim Riga_Corrente As Integer
 
         Riga_Corrente = DataGridC.CurrentRowIndex()
+        If Riga_Corrente = Num_Ce Then
+            Exit Sub
+        End If
         DTCe.Rows(Riga_Corrente).Delete()
         Num_Ce = Num_Ce - 1
         DataGridC_CurrentCellChanged(sender, e)
