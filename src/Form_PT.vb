@@ -97,21 +97,21 @@ Public Class Form_PT
 
     ''' <summary>
     ''' Reads all six Rcal boxes into the globals and rewrites them with two decimals and a dot. For
-    ''' example, typing 250.5 leaves "250.50". The rewrite raises TextChanged, so the globals end up
-    ''' holding the value shown.
+    ''' example, typing 250.5 or 250,5 leaves "250.50": every box here reads a typed comma as the
+    ''' decimal point. The rewrite raises TextChanged, so the globals end up holding the value shown.
     ''' </summary>
     Sub Aggiorna_Rcal()
-        Rcal_Later_Palo_Valle = Val(TB_Rcal_LV.Text)
-        Rcal_Base_Palo_Valle = Val(TB_Rcal_BV.Text)
-        Rcal_Taglio_Palo_Valle = Val(TB_Rcal_TV.Text)
+        Rcal_Later_Palo_Valle = Val(Replace(TB_Rcal_LV.Text, ",", "."))
+        Rcal_Base_Palo_Valle = Val(Replace(TB_Rcal_BV.Text, ",", "."))
+        Rcal_Taglio_Palo_Valle = Val(Replace(TB_Rcal_TV.Text, ",", "."))
 
         TB_Rcal_LV.Text = Format(Rcal_Later_Palo_Valle, "####0.00") : Mid(TB_Rcal_LV.Text, Len(TB_Rcal_LV.Text) - 2, 1) = "."
         TB_Rcal_BV.Text = Format(Rcal_Base_Palo_Valle, "####0.00") : Mid(TB_Rcal_BV.Text, Len(TB_Rcal_BV.Text) - 2, 1) = "."
         TB_Rcal_TV.Text = Format(Rcal_Taglio_Palo_Valle, "####0.00") : Mid(TB_Rcal_TV.Text, Len(TB_Rcal_TV.Text) - 2, 1) = "."
 
-        Rcal_Later_Palo_Monte = Val(TB_Rcal_LM.Text)
-        Rcal_Base_Palo_Monte = Val(TB_Rcal_BM.Text)
-        Rcal_Taglio_Palo_Monte = Val(TB_Rcal_TM.Text)
+        Rcal_Later_Palo_Monte = Val(Replace(TB_Rcal_LM.Text, ",", "."))
+        Rcal_Base_Palo_Monte = Val(Replace(TB_Rcal_BM.Text, ",", "."))
+        Rcal_Taglio_Palo_Monte = Val(Replace(TB_Rcal_TM.Text, ",", "."))
 
         TB_Rcal_LM.Text = Format(Rcal_Later_Palo_Monte, "####0.00") : Mid(TB_Rcal_LM.Text, Len(TB_Rcal_LM.Text) - 2, 1) = "."
         TB_Rcal_BM.Text = Format(Rcal_Base_Palo_Monte, "####0.00") : Mid(TB_Rcal_BM.Text, Len(TB_Rcal_BM.Text) - 2, 1) = "."
@@ -135,7 +135,7 @@ Public Class Form_PT
         If RB7.Checked = True Then Coeff_X = Correl_Pali(7, 1)
         ' RB8 takes the value typed in TB_X, so TB_X must already hold the current Coeff_X.
         If RB8.Checked = True Then
-            If Val(TB_X.Text) <> 0 Then Coeff_X = Val(TB_X.Text)
+            If Val(Replace(TB_X.Text, ",", ".")) <> 0 Then Coeff_X = Val(Replace(TB_X.Text, ",", "."))
             TB_X.Enabled = True
         End If
 
@@ -203,7 +203,7 @@ Public Class Form_PT
             e.Handled = True
 
             ' Enter also reformats the typed coefficient, so "1.6" becomes "1.60".
-            If Val(TB_X.Text) <> 0 Then Coeff_X = Val(TB_X.Text)
+            If Val(Replace(TB_X.Text, ",", ".")) <> 0 Then Coeff_X = Val(Replace(TB_X.Text, ",", "."))
 
             TB_X.Text = Format(Coeff_X, "0.00") : Mid(TB_X.Text, Len(TB_X.Text) - 2, 1) = "."
 
@@ -223,7 +223,7 @@ Public Class Form_PT
 
             ' Val stops at the first character it cannot read. So "12abc" gives 12, and empty text
             ' gives 0.
-            Rcal_Later_Palo_Valle = Val(TB_Rcal_LV.Text)
+            Rcal_Later_Palo_Valle = Val(Replace(TB_Rcal_LV.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
             ' Enter moves focus down the Valle column, then the Monte column, and from TM back to
@@ -242,7 +242,7 @@ Public Class Form_PT
             'Cancella il beep si Windows  
             e.Handled = True
 
-            Rcal_Base_Palo_Valle = Val(TB_Rcal_BV.Text)
+            Rcal_Base_Palo_Valle = Val(Replace(TB_Rcal_BV.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
             TB_Rcal_TV.Select()
@@ -257,7 +257,7 @@ Public Class Form_PT
             'Cancella il beep si Windows  
             e.Handled = True
 
-            Rcal_Taglio_Palo_Valle = Val(TB_Rcal_TV.Text)
+            Rcal_Taglio_Palo_Valle = Val(Replace(TB_Rcal_TV.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
             TB_Rcal_LM.Select()
@@ -272,7 +272,7 @@ Public Class Form_PT
             'Cancella il beep si Windows  
             e.Handled = True
 
-            Rcal_Later_Palo_Monte = Val(TB_Rcal_LM.Text)
+            Rcal_Later_Palo_Monte = Val(Replace(TB_Rcal_LM.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
             TB_Rcal_BM.Select()
@@ -287,7 +287,7 @@ Public Class Form_PT
             'Cancella il beep si Windows  
             e.Handled = True
 
-            Rcal_Base_Palo_Monte = Val(TB_Rcal_BM.Text)
+            Rcal_Base_Palo_Monte = Val(Replace(TB_Rcal_BM.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
             TB_Rcal_TM.Select()
@@ -302,7 +302,7 @@ Public Class Form_PT
             'Cancella il beep si Windows  
             e.Handled = True
 
-            Rcal_Taglio_Palo_Monte = Val(TB_Rcal_TM.Text)
+            Rcal_Taglio_Palo_Monte = Val(Replace(TB_Rcal_TM.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
             TB_Rcal_LV.Select()
@@ -310,12 +310,12 @@ Public Class Form_PT
     End Sub
 
     Private Sub ButtonOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOk.Click
-        Rcal_Later_Palo_Valle = Val(TB_Rcal_LV.Text)
-        Rcal_Base_Palo_Valle = Val(TB_Rcal_BV.Text)
-        Rcal_Taglio_Palo_Valle = Val(TB_Rcal_TV.Text)
-        Rcal_Later_Palo_Monte = Val(TB_Rcal_LM.Text)
-        Rcal_Base_Palo_Monte = Val(TB_Rcal_BM.Text)
-        Rcal_Taglio_Palo_Monte = Val(TB_Rcal_TM.Text)
+        Rcal_Later_Palo_Valle = Val(Replace(TB_Rcal_LV.Text, ",", "."))
+        Rcal_Base_Palo_Valle = Val(Replace(TB_Rcal_BV.Text, ",", "."))
+        Rcal_Taglio_Palo_Valle = Val(Replace(TB_Rcal_TV.Text, ",", "."))
+        Rcal_Later_Palo_Monte = Val(Replace(TB_Rcal_LM.Text, ",", "."))
+        Rcal_Base_Palo_Monte = Val(Replace(TB_Rcal_BM.Text, ",", "."))
+        Rcal_Taglio_Palo_Monte = Val(Replace(TB_Rcal_TM.Text, ",", "."))
         ' Rk is read from the labels, so the values stored are the two-decimal ones on screen.
         Rk_Later_Palo_Valle = Val(L1.Text)
         Rk_Base_Palo_Valle = Val(L2.Text)
@@ -338,37 +338,37 @@ Public Class Form_PT
 
     Private Sub TB_Rcal_LV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_LV.TextChanged
         ' This fires on every keystroke, so the Rk labels follow the typing.
-        Rcal_Later_Palo_Valle = Val(TB_Rcal_LV.Text)
+        Rcal_Later_Palo_Valle = Val(Replace(TB_Rcal_LV.Text, ",", "."))
 
         Aggiorna_Rk()
     End Sub
 
     Private Sub TB_Rcal_BV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_BV.TextChanged
-        Rcal_Base_Palo_Valle = Val(TB_Rcal_BV.Text)
+        Rcal_Base_Palo_Valle = Val(Replace(TB_Rcal_BV.Text, ",", "."))
 
         Aggiorna_Rk()
     End Sub
 
     Private Sub TB_Rcal_TV_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_TV.TextChanged
-        Rcal_Taglio_Palo_Valle = Val(TB_Rcal_TV.Text)
+        Rcal_Taglio_Palo_Valle = Val(Replace(TB_Rcal_TV.Text, ",", "."))
 
         Aggiorna_Rk()
     End Sub
 
     Private Sub TB_Rcal_LM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_LM.TextChanged
-        Rcal_Later_Palo_Monte = Val(TB_Rcal_LM.Text)
+        Rcal_Later_Palo_Monte = Val(Replace(TB_Rcal_LM.Text, ",", "."))
 
         Aggiorna_Rk()
     End Sub
 
     Private Sub TB_Rcal_BM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_BM.TextChanged
-        Rcal_Base_Palo_Monte = Val(TB_Rcal_BM.Text)
+        Rcal_Base_Palo_Monte = Val(Replace(TB_Rcal_BM.Text, ",", "."))
 
         Aggiorna_Rk()
     End Sub
 
     Private Sub TB_Rcal_TM_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_TM.TextChanged
-        Rcal_Taglio_Palo_Monte = Val(TB_Rcal_TM.Text)
+        Rcal_Taglio_Palo_Monte = Val(Replace(TB_Rcal_TM.Text, ",", "."))
 
         Aggiorna_Rk()
     End Sub
@@ -386,8 +386,8 @@ Public Class Form_PT
     ''' </summary>
     Private Sub TB_X_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_X.TextChanged
 
-        If Val(TB_X.Text) = 0 Then Exit Sub
-        Coeff_X = Val(TB_X.Text)
+        If Val(Replace(TB_X.Text, ",", ".")) = 0 Then Exit Sub
+        Coeff_X = Val(Replace(TB_X.Text, ",", "."))
 
         'Aggiorna Labels 
         L1.Text = Format(Rcal_Later_Palo_Valle / Coeff_X, "####0.00") : Mid(L1.Text, Len(L1.Text) - 2, 1) = "."

@@ -59,8 +59,9 @@ Public Class Form_TIR
     End Sub
     Sub Aggiorna_Rcal()
 
-        ' Val stops at the first non-numeric character, and empty text gives 0.
-        Rcal_Tirante = Val(TB_Rcal_Tir.Text)
+        ' A typed comma is read as the decimal point. Val stops at the first non-numeric character,
+        ' and empty text gives 0.
+        Rcal_Tirante = Val(Replace(TB_Rcal_Tir.Text, ",", "."))
         TB_Rcal_Tir.Text = Format(Rcal_Tirante, "####0.00") : With TB_Rcal_Tir : Mid(.Text, Len(TB_Rcal_Tir.Text) - 2, 1) = "." : End With
 
     End Sub
@@ -74,7 +75,7 @@ Public Class Form_TIR
         If RB5.Checked = True Then Coeff_XT = Correl_Tiranti(5, 1)
         If RB6.Checked = True Then
             ' Only the custom option reads the text box; the presets overwrite it.
-            If Val(TB_X.Text) <> 0 Then Coeff_XT = Val(TB_X.Text)
+            If Val(Replace(TB_X.Text, ",", ".")) <> 0 Then Coeff_XT = Val(Replace(TB_X.Text, ",", "."))
             TB_X.Enabled = True
         End If
         TB_X.Text = Format(Coeff_XT, "0.00") : With TB_X : Mid(.Text, Len(TB_X.Text) - 2, 1) = "." : End With
@@ -129,7 +130,7 @@ Public Class Form_TIR
 
         If e.KeyChar = ChrW(13) Then
             e.Handled = True
-            If Val(TB_X.Text) <> 0 Then Coeff_XT = Val(TB_X.Text)
+            If Val(Replace(TB_X.Text, ",", ".")) <> 0 Then Coeff_XT = Val(Replace(TB_X.Text, ",", "."))
             TB_X.Text = Format(Coeff_XT, "0.00") : With TB_X : Mid(.Text, Len(TB_X.Text) - 2, 1) = "." : End With
             Aggiorna_Rk()
         End If
@@ -140,7 +141,7 @@ Public Class Form_TIR
 
         If e.KeyChar = ChrW(13) Then
             e.Handled = True
-            Rcal_Tirante = Val(TB_Rcal_Tir.Text)
+            Rcal_Tirante = Val(Replace(TB_Rcal_Tir.Text, ",", "."))
             Aggiorna_Rcal()
             Aggiorna_Rk()
         End If
@@ -163,15 +164,15 @@ Public Class Form_TIR
 
     Private Sub TB_Rcal_Tir_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_Rcal_Tir.TextChanged
 
-        Rcal_Tirante = Val(TB_Rcal_Tir.Text)
+        Rcal_Tirante = Val(Replace(TB_Rcal_Tir.Text, ",", "."))
         Aggiorna_Rk()
 
     End Sub
 
     Private Sub TB_X_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TB_X.TextChanged
 
-        If Val(TB_X.Text) = 0 Then Exit Sub
-        Coeff_XT = Val(TB_X.Text)
+        If Val(Replace(TB_X.Text, ",", ".")) = 0 Then Exit Sub
+        Coeff_XT = Val(Replace(TB_X.Text, ",", "."))
         ' Only L1 is updated, so the text being typed is not reformatted.
         L1.Text = Format(Rcal_Tirante / Coeff_XT, "####0.00") : With L1 : Mid(.Text, Len(L1.Text) - 2, 1) = "." : End With
 
