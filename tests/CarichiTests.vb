@@ -40,16 +40,21 @@ Public Class CarichiTests
                    d.BT_Genera_Pali.PerformClick()
                    Dim p = Aperte(Of Form_PT)().Last()
                    p.TB_Rcal_LV.Text = "300" : p.TB_Rcal_BV.Text = "200" : p.TB_Rcal_TV.Text = "100"
-                   p.TB_Rcal_LM.Text = "400" : p.TB_Rcal_BM.Text = "250" : p.TB_Rcal_TM.Text = "120"
+                   p.TB_Rcal_LM.Text = "400" : p.TB_Rcal_BM.Text = "250,5" : p.TB_Rcal_TM.Text = "120"
                    p.RB3.Checked = True
                    Assert.Equal("187.50", p.L1.Text)
                    Attiva(p)
                    p.ButtonOk.PerformClick()
                    Assert.Equal(187.5F, Rk_Later_Palo_Valle)
-                   Assert.Equal(156.25F, Rk_Base_Palo_Monte)
+                   Assert.Equal(156.56F, Rk_Base_Palo_Monte)
 
                    d.BT_Genera_Tiranti.PerformClick()
                    Dim t = Aperte(Of Form_TIR)().Last()
+                   ' A comma typed as the decimal separator, as the Italian locale writes it.
+                   t.RB6.Checked = True
+                   t.TB_Rcal_Tir.Text = "180,6"
+                   t.TB_X.Text = "1,8"
+                   Assert.Equal("100.33", t.L1.Text)
                    t.TB_Rcal_Tir.Text = "180"
                    t.RB3.Checked = True
                    Assert.Equal("105.88", t.L1.Text)
@@ -121,6 +126,16 @@ Public Class CarichiTests
                    Assert.Equal(1, Num_FY)
                    Assert.Equal(-30.0F, FY(1))
                    Assert.Equal(1.0F, x_FY(1))
+                   ' On the new-row line, and in a table with no rows left, Elimina has no row to
+                   ' take away and leaves the table as it is.
+                   d.DataGridY.CurrentCell = New DataGridCell(1, 0)
+                   d.MenuY2.PerformClick()
+                   Assert.Equal(1, Num_FY)
+                   d.DataGridY.CurrentCell = New DataGridCell(0, 0)
+                   d.MenuY2.PerformClick()
+                   Assert.Equal(0, Num_FY)
+                   d.MenuY2.PerformClick()
+                   Assert.Equal(0, Num_FY)
                    d.Close()
                End Sub)
     End Sub
